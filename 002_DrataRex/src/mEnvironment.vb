@@ -173,6 +173,13 @@ Module mEnvironment
             Case 6605 : sRes = "SR05"
             Case 6606 : sRes = "SR06"
             Case 6607 : sRes = "SR07"
+            Case 21 : sRes = "I1"
+            Case 22 : sRes = "I2"
+            Case 23 : sRes = "EXP"
+            Case 25 : sRes = "ERR"
+            Case 26 : sRes = "AUX"
+            Case 27 : sRes = "AUX2"
+            Case 28 : sRes = "U"
         End Select
         Return sRes
     End Function
@@ -226,6 +233,13 @@ Module mEnvironment
         SR05 = 6605
         SR06 = 6606
         SR07 = 6607
+        I1 = 21
+        I2 = 22
+        Exp = 23
+        Err = 25
+        Aux = 26
+        Aux2 = 27
+        U = 28
     End Enum
 
     ''' <summary>
@@ -979,10 +993,10 @@ ex:
         End
     End Sub
     Public Function GetPathExe() As String
-        Return Process.GetCurrentProcess.MainModule.FileName
+        Return System.Reflection.Assembly.GetEntryAssembly().Location
     End Function
     Public Function GetDirExe() As String
-        Return System.IO.Path.GetDirectoryName(Process.GetCurrentProcess.MainModule.FileName)
+        Return System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly().Location)
     End Function
     ''' <summary>
     ''' Returns the parent of the exe folder, e.g. "...\app\bin" gives "...\app". A drive root has

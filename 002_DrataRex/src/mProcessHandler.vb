@@ -83,6 +83,9 @@ Module mProcessHandler
         'check if Process is still running
         If ProcessIsRunning(processname) Then Return response
 
+        ' Under Mono a process is named after its runtime binary: a copy of the runtime named as the
+        ' process, beside it, runs the program under that name.
+        If File.Exists(Path.Combine(sdir, processname)) Then commandline = """" & Processfilename & """ " & commandline : Processfilename = Path.Combine(sdir, processname)
         Dim thread As New Process
         Try
             'Define Start Options

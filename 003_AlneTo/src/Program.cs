@@ -20,7 +20,7 @@ namespace AlneTo {
 
             test = true;
 
-            var sProgramPath = Path.GetDirectoryName(System.Diagnostics.Process.GetCurrentProcess().MainModule.FileName);
+            var sProgramPath = Path.GetDirectoryName(System.Reflection.Assembly.GetEntryAssembly().Location);
             var sDataPath = Directory.GetParent(sProgramPath).FullName;
             var sArchivePath = Path.Combine(Directory.GetParent(sDataPath).FullName, "archive");
             Console.WriteLine(sDataPath);

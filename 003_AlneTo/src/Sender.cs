@@ -309,7 +309,7 @@ namespace AlneTo {
                 }
 
                 if (encrypted) {
-                    var decrypted = AesExample.DecryptStringFromBytes_Aes(buf.ToArray(), Encoding.ASCII.GetBytes(_encryptionKey));
+                    var decrypted = AesExample.DecryptStringFromBytes_Aes(buf.ToArray(), Encoding.ASCII.GetBytes(_encryptionKey), new byte[16]);
                     buf = Encoding.ASCII.GetBytes(decrypted).ToList();
                 }
 

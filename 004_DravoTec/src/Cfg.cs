@@ -40,11 +40,11 @@ namespace DravoTec
         public Cfg(string mainDir, string sysDir) : base()
         {
             _mainDir = mainDir;
-            _pnlDir = Path.Combine(_mainDir, "PNL");
+            _pnlDir = Path.Combine(_mainDir, "pnl");
 
-            _usrDir = Path.Combine(_mainDir, "USR");
+            _usrDir = Path.Combine(_mainDir, "usr");
 
-            _recDir = Path.Combine(_mainDir, "REC");
+            _recDir = Path.Combine(_mainDir, "rec");
             if (!Directory.Exists(_recDir)) Directory.CreateDirectory(_recDir);
 
             _sysDir = sysDir;

@@ -23,6 +23,12 @@ namespace DravoTec
         BadData = 4,
         StartListen = 5,
         StopListen = 6,
+        LISTENER_STARTED = StartListen,
+        LISTENER_STOPED = StopListen,
+        LISTEN_RX_FROM = ByteIn,
+        LISTEN_TX_FROM = ByteOut,
+        LISTEN_ACCEPTED_CONN = Connected,
+        LISTEN_RESET = ConnectionInterrupted,
         PanelOnLine = 7,
         PanelOffLine = 8,
         PanelMaintenance = 9,
@@ -151,6 +157,7 @@ namespace DravoTec
 
     public enum VersionId
     {
+        Test = -1,
         DEMO = 0,
         OB_LIGHT = 101,
         OB_PRO = 102,
@@ -331,6 +338,7 @@ namespace DravoTec
         ZC_CLOSE = 151,
         ZC_PULSE = 152,
         ACQUIRE_REMOTECONTROL = 153,
+        SET_DATETIME = 154,
         /// <summary>
         /// The 9000 range is kept apart from the panel command numbers below it.
         /// </summary>

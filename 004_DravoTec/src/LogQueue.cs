@@ -560,7 +560,7 @@ namespace DravoTec
         {
             Enqueue(_name, "Started", LogLevel.Test, false);
             if (SaveOnDb)
-                dailyEventTables = new DailyEventTables(DateTime.Now, _cfg.RecDir, _cfg.SysDir);
+                dailyEventTables = new DailyEventTables(DateTime.Now, _cfg.RecDir, _cfg.SysDir, this);
         }
 
         public override bool DoWork()

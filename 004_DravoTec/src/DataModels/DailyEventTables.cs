@@ -64,6 +64,10 @@ namespace DravoTec.DataModels
         {
             return CloseDailyExpectedEventsAsync(dt, status).Result;
         }
+        public int ResetDailyExpectedEventsAndNotificationsBeforeDateTime(DateTime dt)
+        {
+            return ResetDailyExpectedEventsAndNotificationsBeforeDateTimeAsync(dt).Result;
+        }
         public int DeleteNextDailyExpectedEvent(DateTime dt)
         {
             return DeleteNextDailyExpectedEventsAsync(dt).Result;

@@ -10,6 +10,26 @@ namespace DravoTec.DataModels
         NetUdp = 4
     }
 
+    /// <summary>
+    /// The receiver kinds as 002's receiver form names them; the values are those of ReceiverType.
+    /// </summary>
+    public enum ConnectorType
+    {
+        XREC = ReceiverType.XREC,
+        TALTAVIO = ReceiverType.NetTaltavio,
+        ContactIdOverTcp = ReceiverType.NetTcp,
+        ContactIdOverUdp = ReceiverType.NetUdp
+    }
+
+    /// <summary>
+    /// Running status written to rec.status: 0 stopped, 1 running.
+    /// </summary>
+    public enum RECEIVER_STATUS
+    {
+        STOPPED = 0,
+        AUTO_START = 1
+    }
+
     public enum NotificationMark
     {
         //Eventi che sono stati visionati e aspettano di essere eliminati
