@@ -123,9 +123,9 @@ namespace AlneTo
             }
             else
             {
-                // The UDP path only shuts the socket down and never sets stopped, so IsRunning
-                // stays true for it.
-                _sck.Shutdown(SocketShutdown.Both);
+                // The UDP path only closes the socket (a shutdown of an unconnected UDP socket
+                // throws) and never sets stopped, so IsRunning stays true for it.
+                _sck.Close();
             }
             AppendLog(LogId.LISTENER_STOPED);
         }

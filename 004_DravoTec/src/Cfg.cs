@@ -158,10 +158,13 @@ namespace DravoTec
 
             AccountUser = xx[0];
             AccountPassword = xx[1];
-            AccountPassword = xx[2];
+            Name = xx[2];
             DeviceMac = xx[3];
             ForwardEnabled = Convert.ToInt16(xx[4]) != 0;
             AC_Domain = xx[5];
+            // The event service follows the domain as 002 sets its cloud URLs from it; a domain
+            // written with its scheme (http://host:port) is the service's address as it stands.
+            EventServiceURL = (AC_Domain.Contains("://") ? AC_Domain.TrimEnd('/') : "https://rcv." + AC_Domain) + "/taltavio/01/event";
 
             if (DeviceMac.Length == 0) ForwardEnabled = false;
             if (AccountUser.Length == 0) ForwardEnabled = false;
