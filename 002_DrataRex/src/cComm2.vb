@@ -450,15 +450,15 @@ Public Class cComm2
         If policyErrors.HasFlag(Net.Security.SslPolicyErrors.RemoteCertificateChainErrors) Then
             For x = 0 To chain.ChainStatus.Length - 1
                 Select Case chain.ChainStatus(x).Status
-                    Case Security.Cryptography.X509Certificates.X509ChainStatusFlags.NoError
+                    Case System.Security.Cryptography.X509Certificates.X509ChainStatusFlags.NoError
                         Continue For
-                    Case Security.Cryptography.X509Certificates.X509ChainStatusFlags.UntrustedRoot
+                    Case System.Security.Cryptography.X509Certificates.X509ChainStatusFlags.UntrustedRoot
                         If SSL_IsKnownRoot(chain, knownRoots) Then Continue For
                         If certStatus.Length > 0 Then
                             certStatus &= ", "
                         End If
                         certStatus &= chain.ChainStatus(x).Status.ToString & ": " & chain.ChainStatus(x).StatusInformation
-                    Case Security.Cryptography.X509Certificates.X509ChainStatusFlags.NotTimeValid
+                    Case System.Security.Cryptography.X509Certificates.X509ChainStatusFlags.NotTimeValid
                         If Not vSSLExcludeNotTimeValid Then
                             If certStatus.Length > 0 Then
                                 certStatus &= ", "

@@ -1416,7 +1416,7 @@ Public Class fAnag
         FBD.Description = GetTXT(1262, mEnvironment.cnMain)
         If FBD.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
 
-        fn = IO.Path.Combine(FBD.SelectedPath, Me.Text & ".pdf")
+        fn = System.IO.Path.Combine(FBD.SelectedPath, Me.Text & ".pdf")
 
         Try
             If File.Exists(fn) Then File.Delete(fn)

@@ -568,7 +568,7 @@ Public Class fMain
         f.WindowState = FormWindowState.Normal
     End Sub
     Private Sub mnuFW_Click(sender As Object, e As EventArgs) Handles mnuFW.Click
-        Dim f As New fFW
+        Dim f As New fFW2
         f.Show()
     End Sub
     Private Sub mnuBackup_Click(sender As Object, e As EventArgs) Handles mnuBackup.Click

@@ -4,7 +4,6 @@ Imports PdfSharp.Pdf
 Partial Public Class fPrg
     Inherits System.Windows.Forms.Form
 
-    Private WithEvents trw2 As mClasses.cTRW
 
 #Region "Radio Panel"
     Private Sub RadioCommandClick(sender As Object, e As EventArgs)

@@ -253,9 +253,12 @@ Module mCfg
             If TypeOf objChild Is MdiClient Then
                 objChild.BackColor = cfgdrawing.BackColor
 
-                i = GetWindowLong(objChild.Handle, GWL_EXSTYLE)
-                i = i And Not WS_EX_CLIENTEDGE
-                SetWindowLong(objChild.Handle, GWL_EXSTYLE, i)
+                ' The window style is a Windows (User32) call, not to be had on other systems.
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                    i = GetWindowLong(objChild.Handle, GWL_EXSTYLE)
+                    i = i And Not WS_EX_CLIENTEDGE
+                    SetWindowLong(objChild.Handle, GWL_EXSTYLE, i)
+                End If
                 objChild.Width = objChild.Width + 1
             End If
 

@@ -135,6 +135,10 @@ Module mDefine
         obMdm
         mwStyle = 70
 
+        ' fUsr types: ENV is the operator record (with login and cloud panels), Op the customer one.
+        obUsr_ENV = obOper
+        obUsr_Op = obCust
+
     End Enum
 
 

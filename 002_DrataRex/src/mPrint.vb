@@ -33,9 +33,9 @@ Module mPrint
 
 
         'Se presente , HDR PDF
-        Dim sfile As String = IO.Path.Combine(sDirImg, cfglayout.imgHdr)
+        Dim sfile As String = System.IO.Path.Combine(sDirImg, cfglayout.imgHdr)
 
-        If IO.File.Exists(sfile) Then
+        If System.IO.File.Exists(sfile) Then
             Dim img As XImage = XImage.FromFile(sfile)
             ' The header image is scaled to the body width while keeping its aspect ratio. For
             ' example, a 1000x200 px image on a 747 wide body is 149.4 high, so BodyT becomes 40 +
@@ -141,9 +141,9 @@ Module mPrint
 
         'Immagine
         Dim img As XImage = Nothing
-        Dim sfile As String = IO.Path.Combine(sDirImg, cfgLayout.imgHdr)
+        Dim sfile As String = System.IO.Path.Combine(sDirImg, cfgLayout.imgHdr)
         ' The image is loaded once and drawn on every page.
-        If IO.File.Exists(sfile) Then img = XImage.FromFile(sfile)
+        If System.IO.File.Exists(sfile) Then img = XImage.FromFile(sfile)
 
         'Linea
         Dim ln = New XPen(XColor.FromArgb(140, 140, 140), 0.5)
@@ -193,10 +193,10 @@ Module mPrint
 
         'Signature
         'Se non è specificata , esce
-        Dim sfile As String = IO.Path.Combine(sDirImg, cfgLayout.imgLogo)
+        Dim sfile As String = System.IO.Path.Combine(sDirImg, cfgLayout.imgLogo)
         ' Returns only when there is no signature text and no logo file. Either one alone is
         ' enough to print the block.
-        If myCfglayout.signature.Length = 0 And Not IO.File.Exists(sfile) Then Return
+        If myCfglayout.signature.Length = 0 And Not System.IO.File.Exists(sfile) Then Return
 
         Dim s As String = Replace(myCfglayout.signature, vbCrLf, "|")
         Dim k() As String
@@ -211,8 +211,8 @@ Module mPrint
             n += gfx.MeasureString(k(i), fBody).Height
         Next
         Dim img As XImage
-        sfile = IO.Path.Combine(sDirImg, cfgLayout.imgLogo)
-        If IO.File.Exists(sfile) Then
+        sfile = System.IO.Path.Combine(sDirImg, cfgLayout.imgLogo)
+        If System.IO.File.Exists(sfile) Then
             img = XImage.FromFile(sfile)
             ' The logo height is counted in pixels on top of the text lines.
             n += img.PixelHeight
@@ -228,14 +228,14 @@ Module mPrint
 
         'Sezioni presenti
         For i As Integer = 0 To UBound(k)
-            gfx.DrawString(k(i), fBody, XBrushes.Black, New Point(cX, cY))
+            gfx.DrawString(k(i), fBody, XBrushes.Black, New XPoint(cX, cY))
             cY += gfx.MeasureString(k(i), fBody).Height
         Next
 
-        sfile = IO.Path.Combine(sDirImg, cfgLayout.imgLogo)
-        If IO.File.Exists(sfile) Then
+        sfile = System.IO.Path.Combine(sDirImg, cfgLayout.imgLogo)
+        If System.IO.File.Exists(sfile) Then
             img = XImage.FromFile(sfile)
-            gfx.DrawImage(img, New Point(cX, cY))
+            gfx.DrawImage(img, New XPoint(cX, cY))
         End If
 
         gfx.Dispose()
@@ -260,7 +260,7 @@ Module mPrint
         End If
 
         Dim rc As XRect = New XRect(cfglayout.p.MarginL, cY, CSng(cfglayout.p.Width - cfglayout.p.MarginR - cfglayout.p.MarginL), h)
-        gfx.DrawString(sTitle, fHdr, Brushes.Black, rc, XStringFormats.TopLeft)
+        gfx.DrawString(sTitle, fHdr, XBrushes.Black, rc, XStringFormats.TopLeft)
 
         cY += h + 5
 
@@ -283,7 +283,7 @@ Module mPrint
             sTitle = GetTXT(398, cnMain)
             h = gfx.MeasureString(sTitle, fBody).Height
             rc = New XRect(cfglayout.p.MarginL, cY, CSng(cfglayout.p.Width - cfglayout.p.MarginR - cfglayout.p.MarginL), h)
-            gfx.DrawString(sTitle, fBody, Brushes.Black, rc, XStringFormats.TopLeft)
+            gfx.DrawString(sTitle, fBody, XBrushes.Black, rc, XStringFormats.TopLeft)
             cY += h + 5
             Return
         End If
@@ -313,7 +313,7 @@ Module mPrint
         Dim f As XFont
         Dim s As String
         Dim clr As System.Drawing.Color
-        Dim ln = New XPen(XColor.FromArgb(grd.GridColor), 0.1)
+        Dim ln = New XPen(XColor.FromArgb(grd.GridColor.ToArgb), 0.1)
 
 
         For c As Integer = 0 To grd.Columns.Count - 1
@@ -327,7 +327,7 @@ Module mPrint
             If clr.IsEmpty Then clr = grd.DefaultCellStyle.BackColor
             brsh = New SolidBrush(clr)
 
-            Dim xbrsh As XBrush = brsh
+            Dim xbrsh As XBrush = New XSolidBrush(XColor.FromArgb(clr.ToArgb))
             gfx.DrawRectangle(xbrsh, rc)
             If grd.CellBorderStyle <> DataGridViewCellBorderStyle.None Then gfx.DrawRectangle(ln, rc)
 
@@ -341,7 +341,7 @@ Module mPrint
             clr = grd.ColumnHeadersDefaultCellStyle.ForeColor
             If clr.IsEmpty Then clr = grd.DefaultCellStyle.ForeColor
             brsh = New SolidBrush(clr)
-            xbrsh = brsh
+            xbrsh = New XSolidBrush(XColor.FromArgb(clr.ToArgb))
             If grd.Columns(c).DefaultCellStyle.Alignment.ToString.Contains("Center") Then
                 ' Centred header text wider than its column is drawn left-aligned, so its start
                 ' stays visible.
@@ -373,7 +373,7 @@ Module mPrint
         Dim xC As Single
         Dim clr As System.Drawing.Color
         Dim brsh As XBrush
-        Dim ln = New XPen(XColor.FromArgb(grd.GridColor), 0.1)
+        Dim ln = New XPen(XColor.FromArgb(grd.GridColor.ToArgb), 0.1)
         Dim f As XFont
 
         Dim rc As XRect
@@ -446,7 +446,7 @@ Module mPrint
                         clr = grd.Rows(i).Cells(c).Style.BackColor
                     End If
                     If clr.IsEmpty Then clr = grd.DefaultCellStyle.BackColor
-                    brsh = New SolidBrush(clr)
+                    brsh = New XSolidBrush(XColor.FromArgb(clr.ToArgb))
                     gfx.DrawRectangle(brsh, rc)
 
                     If grd.CellBorderStyle <> DataGridViewCellBorderStyle.None Then gfx.DrawRectangle(ln, rc)
@@ -474,7 +474,7 @@ Module mPrint
                     End If
 
                     If clr.IsEmpty = True Then clr = grd.DefaultCellStyle.ForeColor
-                    brsh = New SolidBrush(clr)
+                    brsh = New XSolidBrush(XColor.FromArgb(clr.ToArgb))
 
                     If grd.Columns(c).DefaultCellStyle.Alignment.ToString.Contains("Center") Then
                         gfx.DrawString(s, f, brsh, rc, XStringFormats.TopCenter)

@@ -31,3 +31,26 @@ CREATE TABLE pnl_protocolli (pnl INTEGER, id INTEGER, txt TEXT COLLATE NOCASE);
 CREATE TABLE tbl (id INTEGER PRIMARY KEY, idp INTEGER, lng INTEGER, txt TEXT COLLATE NOCASE, grp INTEGER, grptxt TEXT COLLATE NOCASE, objrip VARCHAR(255) COLLATE NOCASE, obj VARCHAR(255) COLLATE NOCASE, del SMALLINT, map INTEGER, rip INTEGER, ord INTEGER, type SMALLINT, maxi INTEGER, tblr INTEGER, nbr INTEGER, sbr INTEGER, offsetr INTEGER, tblsup INTEGER);
 CREATE TABLE tblcalc (id INTEGER PRIMARY KEY, idp INTEGER, ord INTEGER, nb INTEGER, sb INTEGER, mb INTEGER, offset INTEGER, offset2 INTEGER, nrip INTEGER, offsetrip INTEGER, rule SMALLINT, v1 DOUBLE, v2 DOUBLE);
 INSERT INTO opt (upg) VALUES (0);
+
+-- ======== Panel model 24 (test model of the programming window; its program DB is data/sys/24.sql, its default
+-- image data/sys/prg/24.sql). Object rows are added only where no row of the same object exists above.
+INSERT INTO pnl_serie (id, txt, cpy, cvt, cloud, ord, out) VALUES (24, 'Serie di prova', 'AX', 0, 0, 24, 0);
+INSERT INTO pnl (id, txt, txt_large, cpy, px, sz, mw, hlp, serie, ord, out, modules, fw, chkv, chkvv, sb1, eb1, sb2, eb2, sb3, eb3, sb4, eb4, sb5, eb5, n_01, nb_01, nb_02, nb_04, sb_01, sb_02, sb_03, sb_04, sb_05, sb_06, sb_07, sb_09, pa_01, pa_02, pa_03, pa_04, pa_05)
+  VALUES (24, 'Modello 24', '|l1:Modello 24|', 'AX', '--', 1024, 1, '', 24, 24, 0, NULL, 0, 0, 0, 0, 1023, 0, 0, 0, 0, 0, 0, 0, 0, 255, 8, 128, 0, 0, 32, 16, 19, 24, 28, 0, 30, 0, 204, 0, 32, 170);
+INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'GR', 'Gruppi', 1, 0, 3201, 0, 0, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='GR');
+INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'ZO', 'Zone', 2, 0, 3202, 0, 0, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='ZO');
+INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT o, o, 90, 0, 0, 0, 0, 0, 0 FROM (SELECT 'PP' AS o UNION SELECT 'PB' UNION SELECT 'TL' UNION SELECT 'GS') WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj.obj=o);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 0, 'Inserisci', 1, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=0);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 1, 'Inserisci interno', 2, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=1);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 2, 'Inserisci parziale', 3, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=2);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 3, 'Disinserisci', 4, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=3);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 0, 'Escludi', 7, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=0);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 1, 'Includi', 8, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=1);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 2, 'Reset', 18, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=2);
+INSERT INTO pnl_obj (pnl, obj, maxi, sb, nb, mb, tbl, offset, ob, sb_2, nb_2, tbl_2, offset_2) VALUES (24, 'GR', 4, 192, 16, 0, 0, 16, 1, 0, 0, 0, 0);
+INSERT INTO pnl_obj (pnl, obj, maxi, sb, nb, mb, tbl, offset, ob, sb_2, nb_2, tbl_2, offset_2) VALUES (24, 'ZO', 8, 64, 16, 0, 0, 16, 1, 0, 0, 0, 0);
+INSERT INTO pnl_cmd (pnl, obj, cmd, obj_ord, ob) SELECT 24, obj, id, obj_ord, 1 FROM obj_cmd WHERE obj IN ('GR', 'ZO') AND mw=1;
+INSERT INTO obj_sty (obj, txt, lng, img, def, ord, cpy) SELECT o, t, 0, 0, 1, 1, 'AX' FROM (SELECT 'GR' AS o, 'Gruppo' AS t UNION SELECT 'ZO', 'Zona' UNION SELECT 'PP', 'PP' UNION SELECT 'PB', 'PB' UNION SELECT 'TL', 'TL' UNION SELECT 'GS', 'GS') WHERE NOT EXISTS (SELECT 1 FROM obj_sty WHERE obj_sty.obj=o);
+INSERT INTO obj_sty (obj, txt, lng, img, def, ord, cpy) SELECT '', 'Testo', 0, 0, 0, 1, 'AX' WHERE NOT EXISTS (SELECT 1 FROM obj_sty WHERE obj='');
+INSERT INTO obj_sty_sts (sty, stsusr, txt) SELECT obj_sty.id, 0, s.t FROM obj_sty, (SELECT 'GR' AS o, 'Inserito' AS t UNION SELECT 'GR', 'Disinserito' UNION SELECT 'ZO', 'Riposo' UNION SELECT 'ZO', 'Allarme' UNION SELECT 'ZO', 'Esclusa') AS s
+  WHERE obj_sty.obj=s.o AND obj_sty.def=1 AND NOT EXISTS (SELECT 1 FROM obj_sty_sts WHERE obj_sty_sts.sty=obj_sty.id);

@@ -1,0 +1,204 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fRecDB
+    Inherits System.Windows.Forms.Form
+
+    'Form esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Richiesto da Progettazione Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: la procedura che segue è richiesta da Progettazione Windows Form
+    'Può essere modificata in Progettazione Windows Form.  
+    'Non modificarla nell'Editor del codice.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.pFlt = New System.Windows.Forms.Panel()
+        Me.dtp = New System.Windows.Forms.DateTimePicker()
+        Me.cmbKind = New System.Windows.Forms.ComboBox()
+        Me.txtFind = New System.Windows.Forms.TextBox()
+        Me.btnFind = New System.Windows.Forms.Button()
+        Me.lsw = New System.Windows.Forms.ListView()
+        Me.cdtR = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.cdt = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ctm = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.cpnlCode = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.cpnlName = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.cidC = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.cidS = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.ctxt = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
+        Me.SB = New System.Windows.Forms.ToolStrip()
+        Me.sbCount = New System.Windows.Forms.ToolStripLabel()
+        Me.pFlt.SuspendLayout()
+        Me.SB.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'pFlt
+        '
+        Me.pFlt.Controls.Add(Me.btnFind)
+        Me.pFlt.Controls.Add(Me.txtFind)
+        Me.pFlt.Controls.Add(Me.cmbKind)
+        Me.pFlt.Controls.Add(Me.dtp)
+        Me.pFlt.Dock = System.Windows.Forms.DockStyle.Top
+        Me.pFlt.Location = New System.Drawing.Point(0, 0)
+        Me.pFlt.Name = "pFlt"
+        Me.pFlt.Size = New System.Drawing.Size(908, 36)
+        Me.pFlt.TabIndex = 0
+        '
+        'dtp
+        '
+        Me.dtp.Format = System.Windows.Forms.DateTimePickerFormat.Short
+        Me.dtp.Location = New System.Drawing.Point(6, 7)
+        Me.dtp.Name = "dtp"
+        Me.dtp.Size = New System.Drawing.Size(120, 21)
+        Me.dtp.TabIndex = 0
+        '
+        'cmbKind
+        '
+        Me.cmbKind.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me.cmbKind.Location = New System.Drawing.Point(134, 7)
+        Me.cmbKind.Name = "cmbKind"
+        Me.cmbKind.Size = New System.Drawing.Size(200, 21)
+        Me.cmbKind.TabIndex = 1
+        Me.cmbKind.Tag = "NOTXT"
+        '
+        'txtFind
+        '
+        Me.txtFind.Location = New System.Drawing.Point(342, 7)
+        Me.txtFind.Name = "txtFind"
+        Me.txtFind.Size = New System.Drawing.Size(260, 21)
+        Me.txtFind.TabIndex = 2
+        '
+        'btnFind
+        '
+        Me.btnFind.Location = New System.Drawing.Point(610, 5)
+        Me.btnFind.Name = "btnFind"
+        Me.btnFind.Size = New System.Drawing.Size(110, 25)
+        Me.btnFind.TabIndex = 3
+        Me.btnFind.Text = "0694 Filtra"
+        Me.btnFind.UseVisualStyleBackColor = True
+        '
+        'lsw
+        '
+        Me.lsw.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.lsw.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.cdtR, Me.cdt, Me.ctm, Me.cpnlCode, Me.cpnlName, Me.cidC, Me.cidS, Me.ctxt})
+        Me.lsw.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lsw.FullRowSelect = True
+        Me.lsw.HideSelection = False
+        Me.lsw.Location = New System.Drawing.Point(0, 36)
+        Me.lsw.Name = "lsw"
+        Me.lsw.Size = New System.Drawing.Size(908, 382)
+        Me.lsw.TabIndex = 1
+        Me.lsw.UseCompatibleStateImageBehavior = False
+        Me.lsw.View = System.Windows.Forms.View.Details
+        '
+        'cdtR
+        '
+        Me.cdtR.Name = "dtR"
+        Me.cdtR.Text = "Ricezione"
+        Me.cdtR.Width = 140
+        '
+        'cdt
+        '
+        Me.cdt.Name = "dt"
+        Me.cdt.Text = "Data"
+        Me.cdt.Width = 70
+        '
+        'ctm
+        '
+        Me.ctm.Name = "tm"
+        Me.ctm.Text = "Ora"
+        Me.ctm.Width = 70
+        '
+        'cpnlCode
+        '
+        Me.cpnlCode.Name = "pnlCode"
+        Me.cpnlCode.Text = "0322 codice impianto"
+        Me.cpnlCode.Width = 90
+        '
+        'cpnlName
+        '
+        Me.cpnlName.Name = "pnlName"
+        Me.cpnlName.Text = "0034 impianto"
+        Me.cpnlName.Width = 160
+        '
+        'cidC
+        '
+        Me.cidC.Name = "idC"
+        Me.cidC.Text = "Categoria"
+        Me.cidC.Width = 110
+        '
+        'cidS
+        '
+        Me.cidS.Name = "idS"
+        Me.cidS.Text = "Evento"
+        Me.cidS.Width = 60
+        '
+        'ctxt
+        '
+        Me.ctxt.Name = "txt"
+        Me.ctxt.Text = "0302 Descrizione"
+        Me.ctxt.Width = 320
+        '
+        'SB
+        '
+        Me.SB.Dock = System.Windows.Forms.DockStyle.Bottom
+        Me.SB.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.SB.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sbCount})
+        Me.SB.Location = New System.Drawing.Point(0, 418)
+        Me.SB.Name = "SB"
+        Me.SB.RenderMode = System.Windows.Forms.ToolStripRenderMode.System
+        Me.SB.Size = New System.Drawing.Size(908, 25)
+        Me.SB.TabIndex = 2
+        '
+        'sbCount
+        '
+        Me.sbCount.Name = "sbCount"
+        Me.sbCount.Size = New System.Drawing.Size(95, 22)
+        Me.sbCount.Text = "3042 n° elementi"
+        '
+        'fRecDB
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(908, 443)
+        Me.Controls.Add(Me.lsw)
+        Me.Controls.Add(Me.SB)
+        Me.Controls.Add(Me.pFlt)
+        Me.Font = New System.Drawing.Font("Verdana", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Name = "fRecDB"
+        Me.Text = "0017 Archivio eventi"
+        Me.pFlt.ResumeLayout(False)
+        Me.pFlt.PerformLayout()
+        Me.SB.ResumeLayout(False)
+        Me.SB.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents pFlt As Panel
+    Friend WithEvents dtp As DateTimePicker
+    Friend WithEvents cmbKind As ComboBox
+    Friend WithEvents txtFind As TextBox
+    Friend WithEvents btnFind As Button
+    Friend WithEvents lsw As ListView
+    Friend WithEvents cdtR As ColumnHeader
+    Friend WithEvents cdt As ColumnHeader
+    Friend WithEvents ctm As ColumnHeader
+    Friend WithEvents cpnlCode As ColumnHeader
+    Friend WithEvents cpnlName As ColumnHeader
+    Friend WithEvents cidC As ColumnHeader
+    Friend WithEvents cidS As ColumnHeader
+    Friend WithEvents ctxt As ColumnHeader
+    Friend WithEvents SB As ToolStrip
+    Friend WithEvents sbCount As ToolStripLabel
+End Class
