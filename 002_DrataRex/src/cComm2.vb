@@ -2154,7 +2154,7 @@ Public Class cComm2
         Else
             For y As Integer = 0 To Offset - 1
                 For x As Integer = 0 To Dati - 1
-                    vPrg(Address + x + y * Lenght) = (vPrg(Address + x + y * Lenght) And Not (Mask)) Or (al(6 + x + y) And Mask)
+                    vPrg(Address + x + y * Lenght) = (vPrg(Address + x + y * Lenght) And Not (Mask)) Or (al(6 + x + y * Dati) And Mask)
                 Next
             Next
         End If
@@ -2638,6 +2638,8 @@ Public Class cComm2
         cmd.data = New List(Of Byte)
         cmd.txt = cmdText
         Dim hasdata As Boolean = HasElements(CommandData)
+        ' An image-only tool button has no text under Mono (Nothing, not "").
+        If cmdText Is Nothing Then cmdText = ""
         Select Case CommandStatus
             Case eHLD_Command.NoCommand
                 Exit Sub

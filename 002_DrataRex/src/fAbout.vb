@@ -107,7 +107,8 @@ Public Class fAbout
     End Sub
 
     Private Sub lblTaltavio_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblTaltavio.LinkClicked
-        Process.Start(My.Resources.TALTAVIO_WEBSITE)
+        ' Mono opens no address by itself: xdg-open (xdg-utils) opens it in the desktop's browser.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Process.Start(My.Resources.TALTAVIO_WEBSITE) Else Process.Start("xdg-open", """" & My.Resources.TALTAVIO_WEBSITE & """")
     End Sub
 
     Private Sub lnkLic_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkLic.LinkClicked

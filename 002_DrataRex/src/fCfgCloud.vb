@@ -100,8 +100,35 @@ Public Class fCfgCloud
         btnReg.Enabled = False
         WB.Tag = "1"
         Dim URL As String = String.Concat(myCfgCloud.RegisterServiceURL, "?a1=" & myCfgCloud.devicemac, "&a2=" & mMessenger.cManufactorCode, "&a3=0", "&a4=0", "&a5=" + cfgs)
-        WB.Navigate(URL)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+            WB.Navigate(URL)
+        Else
+            RegisterWithoutBrowser(URL)
+        End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono's WebBrowser has no engine here and loads no page. The registration page is then asked
+    ''' for directly and judged by its title as WB_DocumentCompleted judges it: the registration
+    ''' form, which only a browser fills in, opens in the desktop's browser; any other answer, or
+    ''' none, gives UNKNOWN ERROR.
+    ''' </summary>
+    Private Sub RegisterWithoutBrowser(URL As String)
+        Dim page As String = ""
+        Try
+            Using wc As New System.Net.WebClient
+                page = wc.DownloadString(URL)
+            End Using
+        Catch ex As Exception
+        End Try
+        WB.Tag = ""
+        btnReg.Enabled = True
+        If System.Text.RegularExpressions.Regex.IsMatch(page, "<title>\s*taltavio cloud register\s*</title>", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+            Process.Start("xdg-open", """" & URL & """")
+        Else
+            MsgBox("UNKNOWN ERROR", MsgBoxStyle.Information, mEnvironment.myCfg.SoftwareName)
+        End If
     End Sub
 
     Private Sub fCfgCloud_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -117,7 +144,7 @@ Public Class fCfgCloud
                 txtMac.BackColor = Color.Yellow
                 myCfgCloud.devicemac = myLIC2.devicemac
             End If
-        Else
+        ElseIf File.Exists(Path.Combine(myCfg.DirCfg, "_lic")) Then
             ' Il mac registrato non può essere cambiato
             FnDest = Path.Combine(myCfg.DirCfg, "_lic")
             Dim f As New StreamReader(FnDest)

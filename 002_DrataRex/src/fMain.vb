@@ -348,7 +348,8 @@ Public Class fMain
         f.WindowState = FormWindowState.Normal
     End Sub
     Private Sub OpenAxelweb(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
-        System.Diagnostics.Process.Start(My.Resources.TALTAVIO_WEBSITE)
+        ' Mono opens no address by itself: xdg-open (xdg-utils) opens it in the desktop's browser.
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then System.Diagnostics.Process.Start(My.Resources.TALTAVIO_WEBSITE) Else System.Diagnostics.Process.Start("xdg-open", """" & My.Resources.TALTAVIO_WEBSITE & """")
     End Sub
     Private Sub OpenCfgMailing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCfgMailing.Click
         Dim f As New fCfgMailing

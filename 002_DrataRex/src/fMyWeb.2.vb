@@ -130,5 +130,5 @@ Partial Public Class fMyWeb
         cmd.Dispose()
     End Sub
 
-    Private WithEvents wb As WebBrowser
+    Private WithEvents wb As New WebBrowser
 End Class

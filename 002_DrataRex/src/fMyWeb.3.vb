@@ -55,7 +55,7 @@ Partial Public Class fMyWeb
         If IsNothing(n) Then Exit Sub
 
         'DISABILITA ALTRO HOME
-        For Each n2 In tw.Nodes
+        For Each n2 As TreeNode In tw.Nodes
             If n2.ImageKey = "home" Then
                 n2.ImageKey = "pg"
                 n2.SelectedImageKey = "pg"
@@ -75,7 +75,7 @@ Partial Public Class fMyWeb
         If IsNothing(n) Then Exit Sub
 
         'DISABILITA ALTRO INFO
-        For Each n2 In tw.Nodes
+        For Each n2 As TreeNode In tw.Nodes
             If n2.ImageKey = "info" Then
                 n2.ImageKey = "pg"
                 n2.SelectedImageKey = "pg"
@@ -403,21 +403,19 @@ Partial Public Class fMyWeb
     End Function
 
     ''' <summary>
-    ''' The first call loads the template &lt;DirSys&gt;\mw\dratarex_index.htm and the content is filled
-    ''' in WB_DocumentCompleted; later calls rebuild the content directly. Both paths need n1 to be
-    ''' set.
+    ''' Writes the page of n1 from the template &lt;DirSys&gt;\mw\dratarex_index.htm, its path_txt and
+    ''' content elements filled, beside the template as &lt;project name&gt;.htm (so that its images\
+    ''' paths find sys\mw\images), and shows it in wb. Without a selected page nothing is written.
     ''' </summary>
-    Private Sub WB_RefreshPage()
-        wb.SuspendLayout()
-        If IsNothing(wb.Url) Then
-            Dim p1 As String
-            p1 = IO.Path.Combine(mEnvironment.myCfg.DirSys, "mw")
-            p1 = IO.Path.Combine(p1, "dratarex_index.htm")
-            wb.Navigate(p1)
-        Else
-            WB_RefreshContentElement(n1.Name, n1.Text, wb)
-        End If
-        wb.ResumeLayout()
+    Private Sub WB_RefreshPage() Handles btnRefresh.Click
+        If IsNothing(n1) Then Exit Sub
+        Dim p1 As String = IO.Path.Combine(mEnvironment.myCfg.DirSys, "mw")
+        Dim s As String = IO.File.ReadAllText(IO.Path.Combine(p1, "dratarex_index.htm"))
+        s = s.Replace("<span id=path_txt>", "<span id=path_txt>" & n1.Text)
+        s = s.Replace("<div id=content>", "<div id=content>" & WB_RefreshContentElement(n1.Name, n1.Text, Nothing))
+        p1 = IO.Path.Combine(p1, IO.Path.GetFileNameWithoutExtension(myMWFile) & ".htm")
+        IO.File.WriteAllText(p1, s)
+        wb.Navigate(p1)
     End Sub
     Private Sub WB_ResetPage()
         'CANCELLA PATH E CONTENT DELLA PAGINA CORRENTE
@@ -453,25 +451,21 @@ Partial Public Class fMyWeb
         wb.ResumeLayout()
     End Sub
     ''' <summary>
-    ''' The whole list is built into s1 and assigned to InnerHtml once. The template must hold
-    ''' elements "content" and optionally "path_txt"; without "content" nothing is rendered.
+    ''' The whole list is built into s1 and returned; with a document in wb it is also assigned to
+    ''' its element "content" (and sPath to "path_txt") at once.
     ''' </summary>
-    Private Sub WB_RefreshContentElement(ByVal idP As Long, ByVal sPath As String, ByVal wb As WebBrowser)
-        Dim d As HtmlDocument = wb.Document
-        If IsNothing(d) Then
-            Exit Sub
+    Private Function WB_RefreshContentElement(ByVal idP As Long, ByVal sPath As String, ByVal wb As WebBrowser) As String
+        Dim d As HtmlDocument = If(IsNothing(wb), Nothing, wb.Document)
+        Dim hth As HtmlElement = Nothing
+        Dim hhc As HtmlElement = Nothing
+        If Not IsNothing(d) Then
+            hth = d.GetElementById("path_txt")
+            hhc = d.GetElementById("content")
         End If
 
         'ELEMENT HISTORY-PATH
-        Dim hth As HtmlElement = d.GetElementById("path_txt")
         If IsNothing(hth) = False Then
             hth.InnerHtml = sPath
-        End If
-
-        'ELEMENT CONTENT
-        Dim hhc As HtmlElement = d.GetElementById("content")
-        If IsNothing(hhc) Then
-            Exit Sub
         End If
 
         '----------------------------------------------
@@ -642,13 +636,15 @@ Partial Public Class fMyWeb
             cmd1.Dispose()
         End While
 
+        dr.Close()
         cmd.Dispose()
 
         'AGGIORNA ELEMENT INNER HTML
-        hhc.InnerHtml = s1
+        If Not IsNothing(hhc) Then hhc.InnerHtml = s1
 
         PB3.Visible = False '----------------
-    End Sub
+        Return s1
+    End Function
     ''' <summary>
     ''' The element id is sName followed by the id, matching the ids built in
     ''' WB_RefreshContentElement. Example: "cmd" and 15 give "cmd15". A missing document or element
@@ -713,6 +709,7 @@ Partial Public Class fMyWeb
         tmr.Stop()
         Loaded = True
         sp1.Visible = True
+        If trw1.Nodes.Count > 0 Then trw1.SelectedNode = trw1.Nodes(0)
         trw1.Focus()
 
         ' The context menu also serves as the Edit menu dropdown.

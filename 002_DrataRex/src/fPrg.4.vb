@@ -403,6 +403,7 @@ Partial Public Class fPrg
         trw1.Location = New System.Drawing.Point(19, 32)
         trw1.Size = New System.Drawing.Size(132, 179)
         trw1.Name = "trw1"
+        trw1.ContextMenuStrip = cmnuTRW1
         trw1.Dock = DockStyle.Fill
         trw1.ImageList = iml16
         trw1.PathSeparator = " " & Chr(187) & " "

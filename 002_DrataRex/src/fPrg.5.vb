@@ -286,6 +286,7 @@ Partial Public Class fPrg
         GetAllTXT(Me, Nothing, cnMain)
         GetAllTXT(cmnuGRD, Nothing, cnMain)
         GetAllTXT(cmnuTRW2, Nothing, cnMain)
+        GetAllTXT(cmnuTRW1, Nothing, cnMain)
 
         lbl.Tag = lbl.Text
         sNotConnected = GetTXT(1271, cnMain)

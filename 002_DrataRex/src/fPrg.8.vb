@@ -210,6 +210,12 @@ Partial Public Class fPrg
             Invoke(New MethodInvoker(AddressOf RefreshNode))
             Exit Sub
         End If
+        ' What came back from the panel may rename the entries of trw2 too.
+        If trw2.Tag = "" Then
+            For i As Integer = 0 To trw2.Nodes.Count - 1
+                RefreshNode2(trw2.Nodes(i), myCN, myComm.Prg)
+            Next
+        End If
         If IsNothing(grd.CurrentCell) Then Exit Sub
         ' The current cell is remembered so it can be restored after LoadData rebuilds the grid.
         Dim row As Integer = grd.CurrentCell.RowIndex

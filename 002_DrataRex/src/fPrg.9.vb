@@ -714,9 +714,56 @@ Partial Public Class fPrg
     End Sub
 
     Private Sub BGWConnect_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BGWConnect.RunWorkerCompleted
-        ' BGW follows the link while it runs (FormClosing waits for it).
-        If myComm.IsRunning And Not BGW.IsBusy Then BGW.RunWorkerAsync()
+        ' BGW follows the link while it runs (FormClosing waits for it); a failed connection still
+        ' gets its log lines written.
+        If Not BGW.IsBusy Then BGW.RunWorkerAsync()
         CmdMenuHandler()
+    End Sub
+
+    Private Sub btnStop_Click(sender As Object, e As EventArgs) Handles btnStop.Click, mnuStop.Click
+        ' BGW sees the link end, writes its last lines and resets the status and the menus.
+        If myComm.IsRunning Then myComm.StopComm()
+    End Sub
+
+    ''' <summary>
+    ''' The link monitor: writes what cComm2 queues (log lines, and events in their category's
+    ''' colours) to the log pane and hands each log id to the part of the window it concerns, until
+    ''' the link ends or the worker is cancelled.
+    ''' </summary>
+    Private Sub BGW_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGW.DoWork
+        Dim bRunning As Boolean
+        Do
+            ' Read before the queues, so what the link queued as it ended is still written.
+            bRunning = myComm.IsRunning
+            Threading.Thread.Sleep(100)
+            Dim l As cLogs.tLog3
+            While myLogs.Items.TryDequeue(l)
+                Dim s As String = l.DateTime.ToString("HH:mm:ss") & " " & l.Text & " " & l.Note
+                Invoke(New MethodInvoker(Sub() RTB_WriteLog(s.Trim)))
+                Select Case l.ID
+                    Case 47, 48, 49, 50 : RefreshStato()
+                    Case 53 : RefreshAnalogicValue()
+                    Case 54, 56
+                        SomethingToSave = True
+                        RefreshNode()
+                    Case 55 : OpenMemory()
+                    Case 45 : AskForFwVersion()
+                End Select
+                ' The tool items follow the link's state after every line.
+                Invoke(New MethodInvoker(AddressOf CmdMenuHandler))
+            End While
+            Dim ev As cEvents.tEvent
+            While myEvents.Items.TryDequeue(ev)
+                Dim c As tColor = aColors(0)
+                If ev.DataDB.Cat > 0 And ev.DataDB.Cat < aColors.Count Then c = aColors(ev.DataDB.Cat)
+                Dim s As String = ev.SenderDate & " " & ev.SenderTime & " " & ev.Text & " " & ev.Info
+                Invoke(New MethodInvoker(Sub() RTB_WriteLog(s.Trim, c.backcolor, c.forecolor)))
+            End While
+        Loop While bRunning And Not BGW.CancellationPending
+        Invoke(New MethodInvoker(Sub()
+                                     ResetStato()
+                                     CmdMenuHandler()
+                                 End Sub))
     End Sub
 #End Region
 

@@ -931,8 +931,8 @@ Module mMain
     Public Function OpenMW(mwpath As String, prgpath As String, fParent As Form) As fMyWeb
         Dim Frm As Object
         For Each Frm In Application.OpenForms
-            If Frm.GetType.Name.ToLower = "fmyweb2" Then
-                If Frm.myprgfile = mwpath Then
+            If Frm.GetType.Name.ToLower = "fmyweb" Then
+                If Frm.mymwfile = mwpath Then
                     Frm.Focus()
                     Return CType(Frm, fMyWeb)
                 End If

@@ -103,7 +103,9 @@ Module mMessenger
         End If
 
         StWriter = New System.IO.StreamWriter(sFile, True)
-        StWriter.Write(DB_Crypto(sData))
+        ' Enclosed in "|": the readers (GetKeyWords, here and in DravoTec) drop one leading and one
+        ' trailing "|", so an empty first or last field keeps its place.
+        StWriter.Write(DB_Crypto("|" & sData & "|"))
         StWriter.Close()
         StWriter.Dispose()
     End Sub

@@ -17,7 +17,7 @@ CREATE TABLE obj_sts (id INTEGER PRIMARY KEY AUTOINCREMENT, obj VARCHAR(255) COL
 CREATE TABLE obj_sts_usr (id INTEGER PRIMARY KEY AUTOINCREMENT, obj VARCHAR(255) COLLATE NOCASE, txt TEXT COLLATE NOCASE, details TEXT COLLATE NOCASE);
 CREATE TABLE obj_cmd (id INTEGER PRIMARY KEY AUTOINCREMENT, obj VARCHAR(255) COLLATE NOCASE, obj_ord INTEGER, txt TEXT COLLATE NOCASE, cmd INTEGER, lng INTEGER, mw SMALLINT);
 CREATE TABLE obj_sty (id INTEGER PRIMARY KEY, obj VARCHAR(255) COLLATE NOCASE, txt TEXT COLLATE NOCASE, lng INTEGER, img INTEGER, def SMALLINT, ord INTEGER, cpy VARCHAR(255) COLLATE NOCASE);
-CREATE TABLE obj_sty_sts (id INTEGER PRIMARY KEY AUTOINCREMENT, sty INTEGER, stsusr INTEGER, txt TEXT COLLATE NOCASE);
+CREATE TABLE obj_sty_sts (id INTEGER PRIMARY KEY AUTOINCREMENT, sty INTEGER, stsusr INTEGER, txt TEXT COLLATE NOCASE, hdn SMALLINT DEFAULT 0, lvl SMALLINT DEFAULT 0, img2 INTEGER DEFAULT 0);
 CREATE TABLE img (id INTEGER PRIMARY KEY, img VARCHAR(255) COLLATE NOCASE, txt TEXT COLLATE NOCASE, mw SMALLINT, cpy VARCHAR(255) COLLATE NOCASE);
 CREATE TABLE snd (id INTEGER PRIMARY KEY);
 CREATE TABLE pnl (id INTEGER PRIMARY KEY, txt TEXT COLLATE NOCASE, txt_large TEXT COLLATE NOCASE, cpy VARCHAR(255) COLLATE NOCASE, px VARCHAR(255) COLLATE NOCASE, sz INTEGER, mw SMALLINT, hlp VARCHAR(255) COLLATE NOCASE, serie INTEGER, ord INTEGER, out SMALLINT, modules INTEGER, fw SMALLINT, chkv SMALLINT, chkvv SMALLINT, sb1 INTEGER, eb1 INTEGER, sb2 INTEGER, eb2 INTEGER, sb3 INTEGER, eb3 INTEGER, sb4 INTEGER, eb4 INTEGER, sb5 INTEGER, eb5 INTEGER, n_01 INTEGER, nb_01 INTEGER, nb_02 INTEGER, nb_04 INTEGER, sb_01 INTEGER, sb_02 INTEGER, sb_03 INTEGER, sb_04 INTEGER, sb_05 INTEGER, sb_06 INTEGER, sb_07 INTEGER, sb_09 INTEGER, pa_01 BYTE, pa_02 BYTE, pa_03 BYTE, pa_04 BYTE, pa_05 BYTE);
@@ -31,14 +31,15 @@ CREATE TABLE pnl_protocolli (pnl INTEGER, id INTEGER, txt TEXT COLLATE NOCASE);
 CREATE TABLE tbl (id INTEGER PRIMARY KEY, idp INTEGER, lng INTEGER, txt TEXT COLLATE NOCASE, grp INTEGER, grptxt TEXT COLLATE NOCASE, objrip VARCHAR(255) COLLATE NOCASE, obj VARCHAR(255) COLLATE NOCASE, del SMALLINT, map INTEGER, rip INTEGER, ord INTEGER, type SMALLINT, maxi INTEGER, tblr INTEGER, nbr INTEGER, sbr INTEGER, offsetr INTEGER, tblsup INTEGER);
 CREATE TABLE tblcalc (id INTEGER PRIMARY KEY, idp INTEGER, ord INTEGER, nb INTEGER, sb INTEGER, mb INTEGER, offset INTEGER, offset2 INTEGER, nrip INTEGER, offsetrip INTEGER, rule SMALLINT, v1 DOUBLE, v2 DOUBLE);
 INSERT INTO opt (upg) VALUES (0);
+INSERT INTO img (id, img, txt, mw, cpy) VALUES (1, 'mw_gr.png', 'Gruppo', 1, 'AX'), (2, 'mw_zo.png', 'Zona', 1, 'AX');
 
 -- ======== Panel model 24 (test model of the programming window; its program DB is data/sys/24.sql, its default
 -- image data/sys/prg/24.sql). Object rows are added only where no row of the same object exists above.
 INSERT INTO pnl_serie (id, txt, cpy, cvt, cloud, ord, out) VALUES (24, 'Serie di prova', 'AX', 0, 0, 24, 0);
 INSERT INTO pnl (id, txt, txt_large, cpy, px, sz, mw, hlp, serie, ord, out, modules, fw, chkv, chkvv, sb1, eb1, sb2, eb2, sb3, eb3, sb4, eb4, sb5, eb5, n_01, nb_01, nb_02, nb_04, sb_01, sb_02, sb_03, sb_04, sb_05, sb_06, sb_07, sb_09, pa_01, pa_02, pa_03, pa_04, pa_05)
   VALUES (24, 'Modello 24', '|l1:Modello 24|', 'AX', '--', 1024, 1, '', 24, 24, 0, NULL, 0, 0, 0, 0, 1023, 0, 0, 0, 0, 0, 0, 0, 0, 255, 8, 128, 0, 0, 32, 16, 19, 24, 28, 0, 30, 0, 204, 0, 32, 170);
-INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'GR', 'Gruppi', 1, 0, 3201, 0, 0, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='GR');
-INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'ZO', 'Zone', 2, 0, 3202, 0, 0, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='ZO');
+INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'GR', 'Gruppi', 1, 0, 3201, 0, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='GR');
+INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'ZO', 'Zone', 2, 0, 3202, 0, 0, 2, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='ZO');
 INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT o, o, 90, 0, 0, 0, 0, 0, 0 FROM (SELECT 'PP' AS o UNION SELECT 'PB' UNION SELECT 'TL' UNION SELECT 'GS') WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj.obj=o);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 0, 'Inserisci', 1, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=0);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 1, 'Inserisci interno', 2, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=1);

@@ -15,7 +15,8 @@ class Handler:
 
 
 def authenticate(server, session, envelope, mechanism, auth_data):
-    return AuthResult(success=auth_data.login.decode() == user and auth_data.password.decode() == password)
+    # handled=False: a refusal is answered 535 by the server itself.
+    return AuthResult(success=auth_data.login.decode() == user and auth_data.password.decode() == password, handled=False)
 
 
 controller = Controller(Handler(), hostname='127.0.0.1', port=port, authenticator=authenticate, auth_require_tls=False)

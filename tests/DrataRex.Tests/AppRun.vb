@@ -1,6 +1,9 @@
 Imports System.Diagnostics
 Imports System.Threading
 
+' The program's windows share one display and one GTK state: tests run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs DrataRex.exe of a site in an application domain of its own, so that the program finds its
 ''' folders from its own exe as it does when mono runs it. Steps run inside that domain, on the
@@ -26,7 +29,8 @@ Friend Class AppRun
         main.SetApartmentState(ApartmentState.STA)
         main.IsBackground = True
         main.Start()
-        Agent = CType(domain.CreateInstanceFromAndUnwrap(GetType(Agent).Assembly.Location, GetType(Agent).FullName), Agent)
+        ' The copy beside the exe: its DrataRex is the running one, not the build output's.
+        Agent = CType(domain.CreateInstanceFromAndUnwrap(Path.Combine(bin, Path.GetFileName(GetType(Agent).Assembly.Location)), GetType(Agent).FullName), Agent)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -1,0 +1,247 @@
+Imports System.Threading
+Imports DrataRex.My
+Imports Stubs
+
+''' <summary>
+''' Steps that run in the program's domain, on its window thread (no fields: the type loads there
+''' without the panel's assembly). Their arguments come through environment variables.
+''' </summary>
+Friend Module PrgSteps
+
+    Function CloseLicence() As String
+        MyProject.Forms.fLic2.Close()
+        Return ""
+    End Function
+
+    Function Login() As String
+        MyProject.Forms.fLogin.txtUID.Text = "123456"
+        MyProject.Forms.fLogin.txtPWD.Text = "123456"
+        MyProject.Forms.fLogin.BeginInvoke(Sub() MyProject.Forms.fLogin.btnOK.PerformClick())
+        Return ""
+    End Function
+
+    Function OpenPrg() As String
+        ' The texts of the language file, as a first start loads them.
+        LanguageImport(myCfg, cnMain, True, False)
+        OpenFile(myCpy, Path.Combine(myCfg.DirDataPanel, "12", "test.prg"), MyProject.Forms.fMain)
+        Return ""
+    End Function
+
+    ''' <summary>The programming window.</summary>
+    Function Prg() As fPrg
+        Return Application.OpenForms.OfType(Of fPrg).First()
+    End Function
+
+    ''' <summary>A control of fPrg by name (for those the form keeps in private fields).</summary>
+    Function Find(Of T As Control)(name As String) As T
+        Return CType(Prg.Controls.Find(name, True)(0), T)
+    End Function
+
+    ''' <summary>Connects as fPnl's GoNET does, with the panel's address.</summary>
+    Function Connect() As String
+        Prg.StartComm(Environment.GetEnvironmentVariable("DRX_PANEL"))
+        Return ""
+    End Function
+
+    Function LogPane() As String
+        Return Prg.RTB.Text
+    End Function
+
+    ''' <summary>Clicks the item of fPrg named in DRX_ITEM once it is enabled, as a user would.</summary>
+    Function ClickItem() As String
+        Dim f As fPrg = Prg()
+        Dim it As ToolStripItem = CType(f.GetType().GetProperty(Environment.GetEnvironmentVariable("DRX_ITEM"), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripItem)
+        If Not it.Enabled Then Return "disabled"
+        f.BeginInvoke(Sub() it.PerformClick())
+        Return "clicked"
+    End Function
+
+    Function AnswerMessage() As String
+        Dim m As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType().Name = "MessageBoxForm")
+        m.Controls.OfType(Of Button).First(Function(b) b.Text = Environment.GetEnvironmentVariable("DRX_BUTTON")).PerformClick()
+        Return ""
+    End Function
+
+    Function Zone1() As String
+        Return Find(Of TreeView)("trw2").Nodes(0).Text & "|" & FirstCell()
+    End Function
+
+    Function FirstCell() As String
+        Return Find(Of DataGridView)("grd").Rows(0).Cells(1).Value.ToString.Trim
+    End Function
+
+    Function ToolState() As String
+        With Prg()
+            Return "start=" & .btnStart.Enabled & " stop=" & .btnStop.Enabled & " rec=" & .btnDownload.Enabled
+        End With
+    End Function
+
+    Function SelectCommunication() As String
+        Dim t As TreeView = Find(Of TreeView)("trw1")
+        t.SelectedNode = t.Nodes(0).Nodes(3)
+        Return t.SelectedNode.Text
+    End Function
+End Module
+
+''' <summary>
+''' A logged-in DrataRex with the texts of its language file, the programming window open on
+''' archive/pnl/12/test.prg (a copy of the shipped sys/24.prg), and a simulated panel of model 24 on
+''' 127.0.0.1 whose memory holds the same program with zone 1 named "Porta".
+''' </summary>
+Friend Class PrgRun
+    Implements IDisposable
+
+    Public ReadOnly Site As New Site()
+    Public ReadOnly Panel As SimulatedPanel
+    Public ReadOnly App As AppRun
+    Public ReadOnly PrgFile As String
+
+    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
+        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1;")
+        Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
+        Directory.CreateDirectory(dir)
+        File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
+        PrgFile = Path.Combine(dir, "test.prg")
+        File.Copy(Path.Combine(Site.Base, "sys", "24.prg"), PrgFile)
+        Panel = New SimulatedPanel(model, code, 1024) With {.BlockSize = 128, .IdleMs = 100, .Prg = File.ReadAllBytes(PrgFile)}
+        Text.Encoding.ASCII.GetBytes("Porta   ").CopyTo(Panel.Prg, 64)
+        Panel.Start()
+        Environment.SetEnvironmentVariable("DRX_PANEL", "127.0.0.1:" & Panel.Port.ToString)
+        App = New AppRun(Site.Bin)
+        Assert.True(App.Agent.WaitForm("fLic2"), "fLic2")
+        RunUntil(AddressOf CloseLicence, Function() Not App.Agent.Forms().Contains("fLic2"))
+        RunUntil(AddressOf Login, Function() App.Agent.WaitForm("fMain", 3))
+        RunUntil(AddressOf OpenPrg, Function() App.Agent.WaitForm("fPrg", 3))
+    End Sub
+
+    ''' <summary>Runs step until done holds: a window may not take a click before it is ready.</summary>
+    Private Sub RunUntil(stepToRun As Func(Of String), done As Func(Of Boolean))
+        For i As Integer = 1 To 20
+            App.Agent.Run(stepToRun)
+            Thread.Sleep(300)
+            If done() Then Exit Sub
+        Next
+        Assert.True(done(), stepToRun.Method.Name)
+    End Sub
+
+    ''' <summary>Runs step until check holds on its result, for up to 20 s; gives the last result.</summary>
+    Public Function WaitFor(stepToRun As Func(Of String), check As Func(Of String, Boolean)) As String
+        Dim r As String = ""
+        For i As Integer = 1 To 100
+            r = App.Agent.Run(stepToRun)
+            If check(r) Then Exit For
+            Thread.Sleep(200)
+        Next
+        Return r
+    End Function
+
+    ''' <summary>Waits up to 20 s for a condition on this side (the panel's memory).</summary>
+    Public Shared Sub Until(check As Func(Of Boolean))
+        For i As Integer = 1 To 100
+            If check() Then Exit Sub
+            Thread.Sleep(200)
+        Next
+    End Sub
+
+    ''' <summary>Waits until the log pane holds text count times.</summary>
+    Public Function WaitLog(text As String, Optional count As Integer = 1) As String
+        Dim r As String = WaitFor(AddressOf LogPane, Function(s) s.Split({text}, StringSplitOptions.None).Length > count)
+        Assert.True(r.Split({text}, StringSplitOptions.None).Length > count, r)
+        Return r
+    End Function
+
+    ''' <summary>Clicks the named tool item or menu item of fPrg (later, so that a message box it opens can be answered).</summary>
+    Public Sub Click(item As String)
+        Environment.SetEnvironmentVariable("DRX_ITEM", item)
+        Assert.Equal("clicked", WaitFor(AddressOf ClickItem, Function(s) s = "clicked"))
+    End Sub
+
+    ''' <summary>Waits for a message box and presses its button with the given text.</summary>
+    Public Sub Answer(button As String)
+        Assert.True(App.Agent.WaitForm("MessageBoxForm"), "MessageBoxForm")
+        Environment.SetEnvironmentVariable("DRX_BUTTON", button)
+        App.Agent.Run(AddressOf AnswerMessage)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' The panel hangs up first, so the program's link has ended when it is closed, and the
+        ' program is saved, so that closing asks nothing.
+        Panel.Stop()
+        Click("btnSave")
+        App.Dispose()
+    End Sub
+End Class
+
+Public Class PanelTests
+
+    <Fact>
+    Public Sub ConnectsLogsInAndDisconnects()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            Assert.Equal("start=False stop=True rec=True", r.WaitFor(AddressOf ToolState, Function(s) s.EndsWith("rec=True")))
+            Assert.True(r.Panel.LoggedIn)
+            r.Click("btnStop")
+            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+            Assert.False(r.Panel.Connected)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadsAndWritesTheProgrammingWithAndWithoutCodesAndStops()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnDownload")
+            r.WaitLog("Trasferimento programmazione completato")
+            Assert.Equal("1 Porta|Porta", r.App.Agent.Run(AddressOf Zone1))
+
+            ' Without codes the panel's code (byte 16) stays as it is; with codes it is written too.
+            r.Panel.Prg(16) = 0
+            Text.Encoding.ASCII.GetBytes("Altro").CopyTo(r.Panel.Prg, 64)
+            r.Click("btnUpload")
+            r.Answer("OK")
+            r.WaitLog("Trasferimento programmazione completato", 2)
+            Dim prg As Byte() = File.ReadAllBytes(r.PrgFile)
+            Assert.Equal("Porta", Text.Encoding.ASCII.GetString(r.Panel.Prg, 64, 5))
+            Assert.Equal(0, r.Panel.Prg(16))
+            r.Click("mnuSend")
+            r.Answer("OK")
+            r.WaitLog("Trasferimento programmazione completato", 3)
+            Assert.Equal(prg, r.Panel.Prg)
+
+            r.Panel.ReplyDelayMs = 300
+            r.Click("btnDownload")
+            r.Click("btnDownloadStop")
+            r.WaitLog("Ricezione interrotta")
+            r.Click("mnuSend")
+            r.Answer("OK")
+            r.Click("btnUploadStop")
+            r.WaitLog("Invio programmazione interrotto")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadsAndSendsOneParameterBlock()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Ricevuto blocco di programmazione")
+            ' The grid cell (zone 1's name) from the panel.
+            r.Click("cmnuGrdRec")
+            r.WaitLog("Ricevuto blocco di programmazione", 2)
+            Assert.Equal("1 Porta|Porta", r.App.Agent.Run(AddressOf Zone1))
+            ' The trw2 node (zone 1) to the panel: its type comes back to 2.
+            r.Panel.Prg(256) = 3
+            r.Click("cmnuTrw2Send")
+            PrgRun.Until(Function() r.Panel.Prg(256) = 2)
+            Assert.Equal(2, r.Panel.Prg(256))
+            ' The trw1 node (communication) from the panel: its code.
+            r.Panel.Prg(18) = &H87
+            Assert.Equal("Comunicazione", r.App.Agent.Run(AddressOf SelectCommunication))
+            Assert.Equal("123456", r.App.Agent.Run(AddressOf FirstCell))
+            r.Click("cmnuTrw1Rec")
+            Assert.Equal("123478", r.WaitFor(AddressOf FirstCell, Function(s) s = "123478"))
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,326 @@
+Imports System.Diagnostics
+Imports System.Net
+Imports System.Reflection
+Imports DravoTec
+Imports DrataRex.My
+
+''' <summary>
+''' The settings, mail, cloud, licence, speech, language, layout and about screens of DrataRex, each
+''' through its menu item's or button's handler on a fresh site. Steps run in the program's domain;
+''' they take their values from DRX_* variables of the (shared) process environment.
+''' </summary>
+Public Class SettingsTests
+
+#Region "Steps"
+    Private Shared Function Env(name As String) As String
+        Return Environment.GetEnvironmentVariable("DRX_" & name)
+    End Function
+
+    ''' <summary>A control or menu item given as "form.member".</summary>
+    Private Shared Function Member(name As String) As Object
+        Dim p() As String = name.Split("."c)
+        Dim f As Form = Application.OpenForms.Cast(Of Form).Last(Function(x) x.Name = p(0))
+        Return f.GetType().GetProperty(p(1), BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(f)
+    End Function
+
+    ''' <summary>Clicks DRX_CLICK as posted input, so that a modal window it opens leaves the step.</summary>
+    Private Shared Function Click() As String
+        Dim c As Object = Member(Env("CLICK"))
+        Application.OpenForms(0).BeginInvoke(Sub() c.PerformClick())
+        Return ""
+    End Function
+
+    ''' <summary>Fills the controls of DRX_FILL (lines "form.control=value"): a check box takes True or False.</summary>
+    Private Shared Function Fill() As String
+        For Each line As String In Env("FILL").Split(ControlChars.Lf)
+            Dim kv() As String = line.Split(New Char() {"="c}, 2)
+            Dim c As Object = Member(kv(0))
+            If TypeOf c Is CheckBox Then c.Checked = CBool(kv(1)) Else c.Text = kv(1).Replace("\n", vbCrLf)
+        Next
+        Return ""
+    End Function
+
+    ''' <summary>The value of DRX_GET ("form.member.property").</summary>
+    Private Shared Function GetValue() As String
+        Dim p As Integer = Env("GET").LastIndexOf(".")
+        Return CStr(CallByName(Member(Env("GET").Remove(p)), Env("GET").Substring(p + 1), CallType.Get))
+    End Function
+
+    ''' <summary>The text of the open message box, which it closes.</summary>
+    Private Shared Function Message() As String
+        Dim m As Form = Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType().Name = "MessageBoxForm")
+        Dim text As String = CStr(m.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(m))
+        m.Close()
+        Return text
+    End Function
+
+    ''' <summary>Answers the open input box with DRX_ANSWER.</summary>
+    Private Shared Function Answer() As String
+        Dim f As Form = Application.OpenForms.Cast(Of Form).First(Function(x) x.GetType() Is GetType(Form) AndAlso x.Controls.OfType(Of TextBox).Any())
+        f.Controls.OfType(Of TextBox).First().Text = Env("ANSWER")
+        f.Controls.OfType(Of Button).First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+        Return ""
+    End Function
+
+    Private Shared Function Txt() As String
+        Return DrataRex.mEnvironment.GetTXT(CLng(Env("TXT")), DrataRex.mEnvironment.cnMain)
+    End Function
+
+    ''' <summary>Sets the version that a licence check would have set: the tests of a gated job begin behind it.</summary>
+    Private Shared Function SetVersion() As String
+        DrataRex.mEnvironment.myCfg.SoftwareVersionID = CInt(Env("VERSION"))
+        Return ""
+    End Function
+
+    ''' <summary>Clicks OK in the language picker, on the second language where the site has one; "" once it is gone.</summary>
+    Private Shared Function ChooseLanguage() As String
+        Dim f As DrataRex.fCfgLng = Application.OpenForms.OfType(Of DrataRex.fCfgLng).FirstOrDefault()
+        If f Is Nothing Then Return ""
+        If f.cmb.Items.Count > 1 Then f.cmb.SelectedIndex = 1
+        f.Button1.PerformClick()
+        Return "open"
+    End Function
+
+    Private Shared Function CloseLicence() As String
+        Dim f As DrataRex.fLic2 = Application.OpenForms.OfType(Of DrataRex.fLic2).FirstOrDefault()
+        If f Is Nothing Then Return ""
+        f.Close()
+        Return "open"
+    End Function
+
+    Private Shared Function Login() As String
+        Dim f = MyProject.Forms.fLogin
+        If Not f.Text.EndsWith("Login") Then Return "loading"
+        f.txtUID.Text = "123456"
+        f.txtPWD.Text = "123456"
+        f.BeginInvoke(Sub() f.btnOK.PerformClick())
+        Return ""
+    End Function
+#End Region
+
+#Region "Helpers"
+    Private Shared Sub SetEnv(name As String, value As String)
+        Environment.SetEnvironmentVariable("DRX_" & name, value)
+    End Sub
+
+    Private Shared Sub ClickOn(app As AppRun, item As String)
+        SetEnv("CLICK", item)
+        app.Agent.Run(AddressOf Click)
+    End Sub
+
+    Private Shared Sub FillIn(app As AppRun, ParamArray values() As String)
+        SetEnv("FILL", String.Join(ControlChars.Lf, values))
+        Assert.Equal("", app.Agent.Run(AddressOf Fill))
+    End Sub
+
+    Private Shared Function Value(app As AppRun, name As String) As String
+        SetEnv("GET", name)
+        Return app.Agent.Run(AddressOf GetValue)
+    End Function
+
+    Private Shared Sub WaitFor(app As AppRun, form As String)
+        Assert.True(app.Agent.WaitForm(form), form & " did not come; open: " & String.Join(", ", app.Agent.Forms()))
+    End Sub
+
+    Private Shared Function MessageShown(app As AppRun) As String
+        WaitFor(app, "MessageBoxForm")
+        Return app.Agent.Run(AddressOf Message)
+    End Function
+
+    Private Shared Function Text(app As AppRun, id As Integer) As String
+        SetEnv("TXT", id.ToString)
+        Return app.Agent.Run(AddressOf Txt)
+    End Function
+
+    Private Shared Sub SetVersion(app As AppRun, version As Integer)
+        SetEnv("VERSION", version.ToString)
+        app.Agent.Run(AddressOf SetVersion)
+    End Sub
+
+    Private Shared Function Until(test As Func(Of Boolean), Optional seconds As Integer = 30) As Boolean
+        Dim stopAt As DateTime = DateTime.Now.AddSeconds(seconds)
+        Do Until test()
+            If DateTime.Now > stopAt Then Return False
+            Threading.Thread.Sleep(500)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' A first start of the site up to fMain: language, the licence dialog closed, login as 123456.
+    ''' </summary>
+    Private Shared Function Start(site As Site) As AppRun
+        Dim app As New AppRun(site.Bin)
+        Try
+            WaitFor(app, "fCfgLng")
+            Assert.True(Until(Function() app.Agent.Run(AddressOf ChooseLanguage) = ""))
+            WaitFor(app, "fLic2")
+            Assert.True(Until(Function() app.Agent.Run(AddressOf CloseLicence) = ""))
+            WaitFor(app, "fLogin")
+            Assert.True(Until(Function() app.Agent.Run(AddressOf Login) = ""), "login: " & String.Join(", ", app.Agent.Forms()))
+            WaitFor(app, "fMain")
+        Catch
+            app.Dispose()
+            Throw
+        End Try
+        Return app
+    End Function
+
+    Private Shared Sub WriteCfg(site As Site, name As String, fields As String)
+        File.WriteAllText(Path.Combine(site.Base, "sys", "cfg", name), Functions.DB_Crypto(fields))
+    End Sub
+
+    Private Shared Function ReadCfg(site As Site, name As String) As String
+        Return Functions.DB_Decrypto(File.ReadAllText(Path.Combine(site.Base, "sys", "cfg", name)))
+    End Function
+
+    ''' <summary>A free port that DravoTec's Cfg reads too (it takes the SMTP port as an Int16).</summary>
+    Private Shared Function FreePort() As Integer
+        Dim rnd As New Random()
+        Do
+            Dim l As New Sockets.TcpListener(IPAddress.Loopback, rnd.Next(20000, 32000))
+            Try
+                l.Start()
+                l.Stop()
+                Return CType(l.LocalEndpoint, IPEndPoint).Port
+            Catch ex As Sockets.SocketException
+            End Try
+        Loop
+    End Function
+
+    ''' <summary>Debian's aiosmtpd on 127.0.0.1 (smtp_server.py): account user / secret; Mails is what it received.</summary>
+    Private Class Smtp
+        Implements IDisposable
+        Public ReadOnly Port As Integer = FreePort()
+        Private ReadOnly file As String = Path.GetTempFileName()
+        Private ReadOnly server As Process
+
+        Public Sub New()
+            server = Process.Start(New ProcessStartInfo("/usr/bin/python3", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "smtp_server.py") & """ " & Port & " user secret """ & file & """") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True})
+            Assert.Equal("ready", server.StandardOutput.ReadLine())
+        End Sub
+
+        Public ReadOnly Property Mails As String
+            Get
+                Return IO.File.ReadAllText(file)
+            End Get
+        End Property
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            server.StandardInput.Close()
+            server.WaitForExit(5000)
+        End Sub
+    End Class
+#End Region
+
+    <Fact>
+    Public Sub MailSettingsAreSavedForTheReceiverAndTheTestMailArrives()
+        Dim site As New Site()
+        Using smtp As New Smtp(), app As AppRun = Start(site)
+            ClickOn(app, "fMain.mnuCfgMailing")
+            WaitFor(app, "fCfgMailing")
+            FillIn(app, "fCfgMailing.txtDesc=Centrale", "fCfgMailing.txtEmail=noreply@example.test", "fCfgMailing.txtSMTP=127.0.0.1",
+                   "fCfgMailing.txtTCP=" & smtp.Port, "fCfgMailing.chkAuth=True", "fCfgMailing.txtUID=user", "fCfgMailing.txtPWD=secret", "fCfgMailing.chkCust=True")
+            ClickOn(app, "fCfgMailing.Button1")
+            Assert.True(Until(Function() app.Agent.Forms().Contains("Form")))
+            SetEnv("ANSWER", "me@example.test")
+            app.Agent.Run(AddressOf Answer)
+            Assert.Equal(Text(app, 539), MessageShown(app))
+            Assert.Contains("To: me@example.test", smtp.Mails)
+            Assert.Contains("From: Centrale <noreply@example.test>", smtp.Mails)
+
+            ClickOn(app, "fCfgMailing.btnSave")
+            Assert.True(Until(Function() Not app.Agent.Forms().Contains("fCfgMailing")))
+        End Using
+        Dim cfg As New CfgMailing(Path.Combine(site.Base, "sys"))
+        cfg.ReadFile()
+        Assert.Equal({"Centrale", "noreply@example.test", "127.0.0.1", "1", "user", "secret", "0", "True", "False"},
+                     {cfg.SenderName, cfg.SenderEmail, cfg.SMTP_Server, cfg.SMTP_Auth.ToString, cfg.SMTP_UserId, cfg.SMTP_UserPassword, cfg.SMTP_SSL.ToString, cfg.CustomersForwardEnabled.ToString, cfg.OperatorsForwardEnabled.ToString})
+    End Sub
+
+    <Fact>
+    Public Sub AWrongSmtpPasswordGivesTheErrorAndSendsNothing()
+        Using smtp As New Smtp(), app As AppRun = Start(New Site())
+            ClickOn(app, "fMain.mnuCfgMailing")
+            WaitFor(app, "fCfgMailing")
+            FillIn(app, "fCfgMailing.txtDesc=Centrale", "fCfgMailing.txtEmail=noreply@example.test", "fCfgMailing.txtSMTP=127.0.0.1",
+                   "fCfgMailing.txtTCP=" & smtp.Port, "fCfgMailing.chkAuth=True", "fCfgMailing.txtUID=user", "fCfgMailing.txtPWD=wrong")
+            SetEnv("ANSWER", "me@example.test")
+            ClickOn(app, "fCfgMailing.Button1")
+            Assert.True(Until(Function() app.Agent.Forms().Contains("Form")))
+            app.Agent.Run(AddressOf Answer)
+            Assert.Contains("535", MessageShown(app))
+            Assert.Equal("", smtp.Mails)
+        End Using
+    End Sub
+
+    ''' <summary>Opens quick mail with a customer's document as fUsr's and fPnl's OpenQuickMail do.</summary>
+    Private Shared Function OpenQuickMail() As String
+        Dim f As New DrataRex.fQuickMail
+        f.MdiParent = MyProject.Forms.fMain
+        f.LoadAttachments({Path.Combine(DrataRex.mEnvironment.myCfg.DirDataUser, "1", "offerta.txt")})
+        f.Show()
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub QuickMailSendsTheChosenDocumentsBehindTheDemoGate()
+        Dim site As New Site()
+        Directory.CreateDirectory(Path.Combine(site.Base, "archive", "usr", "1"))
+        File.WriteAllText(Path.Combine(site.Base, "archive", "usr", "1", "offerta.txt"), "Offerta impianto")
+        Using smtp As New Smtp()
+            WriteCfg(site, "_cfgmailing", "Centrale|noreply@example.test|127.0.0.1|" & smtp.Port & "|1|user|secret|0|0|0")
+            Using app As AppRun = Start(site)
+                app.Agent.Run(AddressOf OpenQuickMail)
+                WaitFor(app, "fQuickMail")
+                FillIn(app, "fQuickMail.txtTO=a@example.test; b@example.test", "fQuickMail.txtCC=c@example.test", "fQuickMail.txtSbj=Stato impianto", "fQuickMail.txtMessage=Test")
+                ' A demo version is refused (message 710) and nothing goes.
+                ClickOn(app, "fQuickMail.btnSend")
+                Assert.Equal(Text(app, 710), MessageShown(app))
+                Assert.Equal("", smtp.Mails)
+
+                SetVersion(app, 102)
+                ClickOn(app, "fQuickMail.btnSend")
+                Assert.Equal(Text(app, 539), MessageShown(app))
+            End Using
+            Assert.Contains("To: a@example.test, b@example.test", smtp.Mails)
+            Assert.Contains("Cc: c@example.test", smtp.Mails)
+            Assert.Contains("Subject: Stato impianto", smtp.Mails)
+            Assert.Contains("filename=offerta.txt", smtp.Mails)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloudSettingsPointTheCloudUrlsAtTheDomainAndRegisterThePc()
+        Dim cloud As New Stubs.CloudService()
+        cloud.Start()
+        Dim site As New Site()
+        ' The device of a PC registered before (the licence files are not made here).
+        WriteCfg(site, "_cfgcloud", "|||PC|0A0B0C0D0E0F|0|taltavio-cloud.example|")
+        Try
+            Using app As AppRun = Start(site)
+                SetVersion(app, 103)
+                ClickOn(app, "fMain.mnuTaltavioCloud")
+                WaitFor(app, "fCfgCloud")
+                Assert.Equal("taltavio-cloud.example", Value(app, "fCfgCloud.txtDomain.Text"))
+                FillIn(app, "fCfgCloud.txtDomain=" & cloud.Url, "fCfgCloud.txtUSR=rossi@example.test", "fCfgCloud.txtPWD=pw", "fCfgCloud.txtName=OFFICE-PC", "fCfgCloud.chkOper=True")
+                ClickOn(app, "fCfgCloud.btnOK")
+                Assert.True(Until(Function() Not app.Agent.Forms().Contains("fCfgCloud")))
+                Dim cfg As New CfgCloud(Path.Combine(site.Base, "sys"))
+                cfg.ReadFile()
+                Assert.Equal({"rossi@example.test", "pw", "OFFICE-PC", "0A0B0C0D0E0F", "True", cloud.Url, cloud.Url & "/taltavio/01/event"},
+                             {cfg.AccountUser, cfg.AccountPassword, cfg.Name, cfg.DeviceMac, cfg.ForwardEnabled.ToString, cfg.AC_Domain, cfg.EventServiceURL})
+
+                ClickOn(app, "fMain.mnuTaltavioCloud")
+                WaitFor(app, "fCfgCloud")
+                ClickOn(app, "fCfgCloud.btnReg")
+                ' The stand-in answers no registration page: the form says so as it does for any other page.
+                Assert.Equal("UNKNOWN ERROR", MessageShown(app))
+            End Using
+            Assert.Equal("a1=0A0B0C0D0E0F&a2=AX&a3=0&a4=0&a5=MC4wLjAuMDowLDA=", cloud.Registrations.Single())
+        Finally
+            cloud.Stop()
+        End Try
+    End Sub
+
+End Class
