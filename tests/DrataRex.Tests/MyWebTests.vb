@@ -420,4 +420,41 @@ Public Class MyWebTests
         End Using
     End Sub
 
+    Private Shared Function ImportZone2WithItsFirstCommand() As String
+        Dim d As fMyWebImport = MwRun.Dialog(Of fMyWebImport)()
+        d.trw.SelectedNode = d.trw.Nodes("ZO")
+        Dim g As DataGridView = d.sp.Panel2.Controls.OfType(Of DataGridView).First()
+        For Each c As String In {"hdn", "hdn1"}
+            g.ClearSelection()
+            g.Rows(1).Cells(c).Selected = True
+            MwRun.Raise(g, "CellMouseDoubleClick", New DataGridViewCellMouseEventArgs(g.Columns(c).Index, 1, 0, 0, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)))
+        Next
+        d.btnOK.PerformClick()
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub TheWizardImportsAZoneWithItsCommandIntoThePage()
+        Using r As New MwRun()
+            r.App.Agent.Run(AddressOf SelectInfo)
+            Open(r, "btnImport", "fMyWebImport")
+            r.App.Agent.Run(AddressOf ImportZone2WithItsFirstCommand)
+            Assert.Contains("Cucina", r.WaitFor(AddressOf Elements, Function(s) s.Contains("Cucina")))
+            Dim id As String = r.Sql("SELECT id FROM struct WHERE idp=2 AND obj='ZO' AND objix=2 AND txt='Cucina';")
+            Assert.NotEqual("", id)
+            Assert.Equal("ESCLUDI|" & r.Site.Sql("archive/obmain.mdb", "SELECT id FROM obj_cmd WHERE obj='ZO' AND obj_ord=0;") & "|2", r.Sql("SELECT txt, cmd, cmdix FROM struct WHERE idp=" & id & ";"))
+            Assert.Equal("1|1|0", r.Sql("SELECT hdn, hdn1, hdn2 FROM base WHERE obj='ZO' AND objix=2;"))
+        End Using
+    End Sub
+
+    Private Shared Function Elements() As String
+        Return MwRun.Items(MwRun.W().lsw2)
+    End Function
+
+    Private Shared Function SelectInfo() As String
+        Dim F As fMyWeb = MwRun.W()
+        F.trw1.SelectedNode = F.trw1.Nodes("2")
+        Return ""
+    End Function
+
 End Class
