@@ -443,7 +443,7 @@ Public Class MyWebTests
             Dim id As String = r.Sql("SELECT id FROM struct WHERE idp=2 AND obj='ZO' AND objix=2 AND txt='Cucina';")
             Assert.NotEqual("", id)
             Assert.Equal("ESCLUDI|" & r.Site.Sql("archive/obmain.mdb", "SELECT id FROM obj_cmd WHERE obj='ZO' AND obj_ord=0;") & "|2", r.Sql("SELECT txt, cmd, cmdix FROM struct WHERE idp=" & id & ";"))
-            Assert.Equal("1|1|0", r.Sql("SELECT hdn, hdn1, hdn2 FROM base WHERE obj='ZO' AND objix=2;"))
+            Assert.Equal("-1|-1|0", r.Sql("SELECT hdn, hdn1, hdn2 FROM base WHERE obj='ZO' AND objix=2;"))
         End Using
     End Sub
 
