@@ -462,6 +462,9 @@ Public Class fMain
         ' shown.
         cmnuRecStart2.Visible = cmnuRecStart2.Enabled
         cmnuRecStop2.Visible = cmnuRecStop2.Enabled
+        ' The File menu's items follow the same state.
+        cmnuRecStart.Enabled = cmnuRecStart2.Enabled
+        cmnuRecStop.Enabled = cmnuRecStop2.Enabled
     End Sub
     Public Sub REC_Start(sender As Object, e As EventArgs) Handles cmnuRecStart2.Click, cmnuRecStart.Click
         StartReceiver()

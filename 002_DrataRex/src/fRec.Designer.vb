@@ -27,9 +27,13 @@ Partial Class fRec
         Me.mnuFile = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuClear = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuRefresh = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRec = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuRecNew = New System.Windows.Forms.ToolStripMenuItem()
         Me.tlb = New System.Windows.Forms.ToolStrip()
         Me.btnClear = New System.Windows.Forms.ToolStripButton()
         Me.btnRefresh = New System.Windows.Forms.ToolStripButton()
+        Me.btnRec = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.btnRecNew = New System.Windows.Forms.ToolStripMenuItem()
         Me.tmr = New System.Windows.Forms.Timer(Me.components)
         Me.lsw = New System.Windows.Forms.ListView()
         Me.cdtR = CType(New System.Windows.Forms.ColumnHeader(), System.Windows.Forms.ColumnHeader)
@@ -49,7 +53,7 @@ Partial Class fRec
         '
         'mnu
         '
-        Me.mnu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile})
+        Me.mnu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFile, Me.mnuRec})
         Me.mnu.Location = New System.Drawing.Point(0, 0)
         Me.mnu.Name = "mnu"
         Me.mnu.Size = New System.Drawing.Size(908, 24)
@@ -75,10 +79,22 @@ Partial Class fRec
         Me.mnuClear.Size = New System.Drawing.Size(213, 22)
         Me.mnuClear.Text = "3043 pulisci monitor"
         '
+        'mnuRec
+        '
+        Me.mnuRec.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuRecNew})
+        Me.mnuRec.Name = "mnuRec"
+        Me.mnuRec.Text = "1291 Ricevitore"
+        '
+        'mnuRecNew
+        '
+        Me.mnuRecNew.Name = "mnuRecNew"
+        Me.mnuRecNew.Tag = "-1"
+        Me.mnuRecNew.Text = "0023 Nuovo"
+        '
         'tlb
         '
         Me.tlb.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
-        Me.tlb.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnRefresh, Me.btnClear})
+        Me.tlb.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnRefresh, Me.btnClear, Me.btnRec})
         Me.tlb.Location = New System.Drawing.Point(0, 24)
         Me.tlb.Name = "tlb"
         Me.tlb.RenderMode = System.Windows.Forms.ToolStripRenderMode.Professional
@@ -96,6 +112,19 @@ Partial Class fRec
         Me.btnClear.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.btnClear.Name = "btnClear"
         Me.btnClear.Text = "3043 pulisci monitor"
+        '
+        'btnRec
+        '
+        Me.btnRec.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.btnRec.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnRecNew})
+        Me.btnRec.Name = "btnRec"
+        Me.btnRec.Text = "1291 Ricevitore"
+        '
+        'btnRecNew
+        '
+        Me.btnRecNew.Name = "btnRecNew"
+        Me.btnRecNew.Tag = "-1"
+        Me.btnRecNew.Text = "0023 Nuovo"
         '
         'tmr
         '
@@ -209,6 +238,10 @@ Partial Class fRec
     Friend WithEvents tlb As ToolStrip
     Friend WithEvents btnClear As ToolStripButton
     Friend WithEvents btnRefresh As ToolStripButton
+    Friend WithEvents mnuRec As ToolStripMenuItem
+    Friend WithEvents mnuRecNew As ToolStripMenuItem
+    Friend WithEvents btnRec As ToolStripDropDownButton
+    Friend WithEvents btnRecNew As ToolStripMenuItem
     Friend WithEvents tmr As Timer
     Friend WithEvents lsw As ListView
     Friend WithEvents cdtR As ColumnHeader

@@ -18,6 +18,10 @@ Public Class fRec
         Call mCfg.SetFormLayout(Me, fMain, mCfg.myCfgDrawing, 1)
         sbCount.Tag = sbCount.Text
 
+        ' The receiver's own category names (eCategory) stand where eol_cat has no row.
+        For Each c As mEnvironment.eCategory In [Enum].GetValues(GetType(mEnvironment.eCategory))
+            myCats(CInt(c).ToString) = c.ToString
+        Next
         Dim cm As New OleDbCommand("SELECT id, txt FROM eol_cat ORDER BY id", cnMain)
         Dim dr As OleDbDataReader = cm.ExecuteReader
         While dr.Read()
@@ -75,6 +79,24 @@ Public Class fRec
         ' Only the list is cleared: the events stay in the day file and new ones keep coming in.
         lsw.Items.Clear()
         sbCount.Text = sbCount.Tag & ": 0"
+    End Sub
+
+    ''' <summary>
+    ''' Lists the receivers (rec) after the "new" item; each item opens its definition in fRecEdit.
+    ''' </summary>
+    Private Sub RecList_Opening(sender As Object, e As EventArgs) Handles mnuRec.DropDownOpening, btnRec.DropDownOpening
+        Dim items As ToolStripItemCollection = CType(sender, ToolStripDropDownItem).DropDownItems
+        While items.Count > 1
+            items.RemoveAt(1)
+        End While
+        For Each r As DravoTec.DataModels.Receiver In _tables.GetXRECReceivers().Concat(_tables.GetNetReceivers())
+            items.Add(r.Id & " " & r.Name, Nothing, AddressOf RecEdit_Click).Tag = r.Id
+        Next
+    End Sub
+
+    Private Sub RecEdit_Click(sender As Object, e As EventArgs) Handles mnuRecNew.Click, btnRecNew.Click
+        Dim f As New fRecEdit(CInt(sender.Tag), _tables)
+        f.ShowDialog()
     End Sub
 
     Private Sub fRec_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

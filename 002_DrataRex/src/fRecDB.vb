@@ -7,7 +7,8 @@ Imports System.Data.OleDb
 Public Class fRecDB
     Private myKinds As New List(Of Integer)
     Private myCats As New Dictionary(Of String, String)
-    Private myLoading As Boolean = False
+    ' True until Load's CheckFilter: GetAllTXT sets dtp.Text, which raises ValueChanged under Mono.
+    Private myLoading As Boolean = True
     Private ReadOnly myEnc As String() = {"pnlName", "txt"}
 
     Private Sub fRecDB_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -17,14 +18,20 @@ Public Class fRecDB
 
         ' The first entry (kind 0) shows every category.
         cmbKind.Items.Add("*") : myKinds.Add(0)
+        ' The receiver's own category names (eCategory) stand where eol_cat has no row.
+        For Each c As mEnvironment.eCategory In [Enum].GetValues(GetType(mEnvironment.eCategory))
+            myCats(CInt(c).ToString) = c.ToString
+        Next
         Dim cm As New OleDbCommand("SELECT id, txt FROM eol_cat ORDER BY id", cnMain)
         Dim dr As OleDbDataReader = cm.ExecuteReader
         While dr.Read()
-            cmbKind.Items.Add(dr("txt").ToString) : myKinds.Add(CInt(dr("id")))
             myCats(dr("id").ToString) = dr("txt").ToString
         End While
         dr.Close()
         cm.Dispose()
+        For Each k As String In myCats.Keys
+            If k <> "0" Then cmbKind.Items.Add(myCats(k)) : myKinds.Add(CInt(k))
+        Next
 
         CheckFilter(Today, 0, "")
     End Sub

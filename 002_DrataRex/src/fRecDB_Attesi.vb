@@ -3,7 +3,8 @@
 ''' in dtp, by start time, filtered by status (eAttesi) and by a text.
 ''' </summary>
 Public Class fRecDB_Attesi
-    Private myLoading As Boolean = False
+    ' True until Load's CheckFilter: GetAllTXT sets dtp.Text, which raises ValueChanged under Mono.
+    Private myLoading As Boolean = True
     Private ReadOnly myEnc As String() = {"pnlname", "txt"}
     Private ReadOnly myStatus As String() = [Enum].GetNames(GetType(mEnvironment.eAttesi))
 

@@ -3,7 +3,8 @@
 ''' first, filtered by status (1 OK, 2 cancelled, 3 error, 4 sending, 5 expired) and by a text.
 ''' </summary>
 Public Class fRecDB_Notifiche
-    Private myLoading As Boolean = False
+    ' True until Load's CheckFilter: GetAllTXT sets dtp.Text, which raises ValueChanged under Mono.
+    Private myLoading As Boolean = True
     Private ReadOnly myEnc As String() = {"destname", "address", "txt", "txt2"}
     Private ReadOnly myStatus As String() = {"*", "OK", "Annullata", "Errore", "In invio", "Scaduta"}
     Private ReadOnly myTypes As String() = {"", "Cloud", "Email"}

@@ -33,6 +33,8 @@ Public Class fRecEdit
         Else
             txtIp.Text = rec.Ip
             txtPort.Text = rec.Port
+            chkAES.Checked = rec.AeSEnabled
+            txtAesKey.Text = rec.AeSKey
             Select Case rec.Type
                 Case ConnectorType.TALTAVIO
                     cmbProt.SelectedIndex = 0
@@ -46,6 +48,7 @@ Public Class fRecEdit
         gXREC.Visible = rec.Type = ConnectorType.XREC
         gProt.Visible = rec.Type <> ConnectorType.XREC
         llIP.Visible = rec.Type <> ConnectorType.XREC
+        llXREC.Visible = rec.Type = ConnectorType.XREC
     End Sub
     Private Sub FillRec()
         rec.Name = txtName.Text
@@ -60,6 +63,8 @@ Public Class fRecEdit
         Else
             rec.Ip = txtIp.Text
             rec.Port = txtPort.Text
+            rec.AeSEnabled = chkAES.Checked
+            rec.AeSKey = txtAesKey.Text
             Select Case cmbProt.SelectedIndex
                 Case 0
                     rec.Type = ConnectorType.TALTAVIO

@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 ''' <summary>
 ''' Looks for X-REC devices on the local network: every address 1..254 of the network in txtNet
 ''' (the first three numbers of this PC's IPv4 address) that accepts a TCP connection on the port
-''' in txtPort is listed. Opened from a receiver definition (fcaller is an fRecEdit), OK or a
+''' in txtPort and greets as an X-REC (Probe) is listed. Opened from a receiver definition (fcaller is an fRecEdit), OK or a
 ''' double-click copies the chosen address and port into it; from the main menu fcaller is Nothing.
 ''' </summary>
 Public Class fWhoIsOnNet
@@ -25,7 +25,9 @@ Public Class fWhoIsOnNet
     End Sub
 
     ''' <summary>
-    ''' True when ip accepts a TCP connection on port within 800 ms.
+    ''' True when ip accepts a TCP connection on port and then greets, each within 800 ms, as the
+    ''' receiver's XREC link (CommPanel, model 14) expects: a panel-link frame whose payload opens with
+    ''' 0x4F (FC FA SC SA LEN payload CRC, enciphered with the link's key).
     ''' </summary>
     Private Async Function Probe(ip As String, port As Integer) As Task(Of Boolean)
         Using c As New TcpClient
@@ -33,7 +35,11 @@ Public Class fWhoIsOnNet
                 Dim t As Task = c.ConnectAsync(ip, port)
                 If Await Task.WhenAny(t, Task.Delay(800)) Is t Then
                     Await t
-                    Return c.Connected
+                    Dim b(63) As Byte
+                    Dim r As Task(Of Integer) = c.GetStream().ReadAsync(b, 0, b.Length)
+                    If Await Task.WhenAny(r, Task.Delay(800)) IsNot r Then Return False
+                    Dim d As List(Of Byte) = DravoTec.Functions.Taltavio_Decrypto(b.Take(Await r).ToList())
+                    Return d.Count > 5 AndAlso d(5) = &H4F
                 End If
             Catch ex As Exception
             End Try
