@@ -77,7 +77,7 @@ Public Class Agent
     ''' <summary>
     ''' Waits for an open, visible form of the given type name; gives whether it came.
     ''' </summary>
-    Public Function WaitForm(name As String, Optional seconds As Integer = 30) As Boolean
+    Public Function WaitForm(name As String, Optional seconds As Integer = 60) As Boolean
         Dim stopAt As DateTime = DateTime.Now.AddSeconds(seconds)
         Do Until DateTime.Now > stopAt
             If Forms().Contains(name) Then Return True

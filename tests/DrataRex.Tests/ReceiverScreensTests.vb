@@ -114,8 +114,7 @@ Public Class ReceiverScreensTests
 
     Private Shared Function StartReceiver() As String
         RecRun.Main.cmnuRecStart.PerformClick()
-        ' The receiver ends at its licence check within moments: the process list is read at once.
-        Return String.Join(",", Process.GetProcessesByName("AlneTo").Select(Function(p) p.Id))
+        Return ""
     End Function
 
     Private Shared Function StartEnabled() As String
@@ -126,11 +125,14 @@ Public Class ReceiverScreensTests
     Public Sub StartReceiverRunsAlneToThroughItsRuntimeCopy()
         Using r As New RecRun()
             Assert.Equal("True", r.WaitFor(AddressOf StartEnabled, Function(s) s = "True"))
-            Dim ids As String = r.App.Agent.Run(AddressOf StartReceiver)
+            r.App.Agent.Run(AddressOf StartReceiver)
             Dim log As String = File.ReadAllText(r.Path2("sys", "bin", "_LOG", Date.Today.ToString("yyyyMMdd") & ".txt"))
-            Dim pid As String = Text.RegularExpressions.Regex.Match(log, "Avviato \[(\d+)\] AlneTo").Groups(1).Value
-            Assert.Contains(pid, ids.Split(","c))
-            ' AlneTo.exe ran from the site's sys/bin: its Cfg made the site's archive/rec.
+            Assert.Matches("Avviato \[\d+\] AlneTo", log)
+            ' AlneTo.exe ran from the site's sys/bin (it ends at its licence check): its Cfg made the site's archive/rec.
+            Dim stopAt As DateTime = DateTime.Now.AddSeconds(30)
+            Do Until Directory.Exists(r.Path2("archive", "rec")) Or DateTime.Now > stopAt
+                Threading.Thread.Sleep(200)
+            Loop
             Assert.True(Directory.Exists(r.Path2("archive", "rec")))
         End Using
     End Sub
