@@ -1312,6 +1312,7 @@ Public Class fAnag
         ' n starts at the row count, loses one per row and gets it back when the row matches, so
         ' it ends as the number of visible rows: 10 rows with 3 matches give 3.
         n = grd.Rows.Count
+        Dim cm As CurrencyManager = BindingContext(grd.DataSource), v As Integer = -1
         For r = 0 To grd.Rows.Count - 1
             b = False
             n = n - 1
@@ -1334,7 +1335,11 @@ Public Class fAnag
                     End If
                 End If
             Next
-            grd.Rows(r).Visible = b
+            ' Mono hides no row at the grid's currency position: the position moves to a row that
+            ' stays, the next one or the last one kept (with no match at all, one row stays shown).
+            If Not b AndAlso cm.Position = r Then cm.Position = If(r + 1 < cm.Count, r + 1, Math.Max(v, 0))
+            If b Then v = r
+            If b OrElse cm.Position <> r Then grd.Rows(r).Visible = b
         Next
 
         GRD_SetColummAutoSizeMode()

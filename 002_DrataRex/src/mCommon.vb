@@ -115,7 +115,7 @@ Module mCommon
     ''' Codes for OpenUsr/OpenAnag/GetSQL.
     ''' </summary>
     Public Enum AnagWhat
-        Impianti_EOL = 2
+        Impianti_EOL = 34 ' fPnl's picker of expected events: the att ids that LSW_LoadATT reads
         Customers = 32
     End Enum
 
