@@ -126,7 +126,7 @@ Partial Public Class fPnl
         End If
       Next
     ElseIf tbs.SelectedTab Is tbs.TabPages("tabatt") Then
-      mnuEdit.DropDown = Nothing
+      mnuEdit.DropDown = New ToolStripDropDownMenu() ' no drop-down: Mono throws on Nothing
       mnuView3.Checked = True
     End If
   End Sub

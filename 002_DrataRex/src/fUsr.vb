@@ -46,7 +46,7 @@ Public Class fUsr
         ' ATTIVO IL TOOLBAR PER LA TAB ATTIVA
         '
         If tbs.SelectedTab Is tbs.TabPages("tabdata") Then
-            mnuEdit.DropDown = Nothing
+            mnuEdit.DropDown = New ToolStripDropDownMenu() ' no drop-down: Mono throws on Nothing
             mnuView1.Checked = True
         ElseIf tbs.SelectedTab Is tbs.TabPages("tabdoc") Then
             mnuEdit.Enabled = True
@@ -631,6 +631,22 @@ Public Class fUsr
 
     Private Sub cmnuDel_Click(sender As Object, e As EventArgs) Handles cmnuTrash.Click
         LSW_MoveToTrash()
+    End Sub
+
+    ''' <summary>
+    ''' btnDel and cmnuDel, shown when the bin is off (Set_Trash): deletes the selected documents
+    ''' for good, after the confirmation 725.
+    ''' </summary>
+    Private Sub LSW_Del(sender As Object, e As EventArgs) Handles btnDel.Click, cmnuDel.Click
+        If lsw.SelectedItems.Count = 0 Then Exit Sub
+        If MsgBox(GetTXT(725, cnMain), MsgBoxStyle.OkCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2) = vbCancel Then Exit Sub
+        For Each it As ListViewItem In lsw.SelectedItems.Cast(Of ListViewItem).ToArray()
+            Try
+                File.Delete(Path.Combine(myDir, it.Name))
+                it.Remove()
+            Catch ex As Exception
+            End Try
+        Next
     End Sub
 
     Private Sub tmr_Tick(sender As Object, e As EventArgs) Handles tmr.Tick

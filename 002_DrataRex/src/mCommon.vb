@@ -92,7 +92,9 @@ Module mCommon
     End Enum
 
     Public Enum eUserLavel
-        NOTVALID = -1
+        ' A new operator's level: fUsr shows rubrica.lvl as cmbLvl index lvl-1 (1 Operator, 2
+        ' Administrator), and the operator list (GetSQL 30) shows lvl<>0, so it is the lowest, 1.
+        NOTVALID = 1
         INSTALLER = 0
     End Enum
 

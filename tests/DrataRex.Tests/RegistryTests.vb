@@ -1,0 +1,167 @@
+Imports DrataRex.My
+
+''' <summary>
+''' Jobs 2, 3, 5 and 7 of the registries: customers and operators (fUsr), expected-event rules
+''' (fAtt), the bin (fTrash) and backups (fBck), each through its menu item's and buttons' handlers.
+''' </summary>
+Public Class RegistryTests
+
+    Private Shared Function NewOperatorAndCustomer() As String
+        MyProject.Forms.fMain.mnuOper.PerformClick()
+        Grid(30).btnNew.PerformClick()
+        Dim u As DrataRex.fUsr = Open(Of DrataRex.fUsr)()
+        u.txtName.Text = "Op Uno"
+        u.txtUid.Text = "op1"
+        u.txtPwd.Text = "pw1"
+        u.cmbLvl.SelectedIndex = 1
+        u.btnSave.PerformClick()
+        u.Close()
+        MyProject.Forms.fMain.cmnuCust.PerformClick()
+        Grid(32).btnNew.PerformClick()
+        u = Open(Of DrataRex.fUsr)()
+        u.txtName.Text = "Mario Rossi"
+        u.txtEmail.Text = "mario@example.test"
+        u.btnSave.PerformClick()
+        u.Close()
+        Return ""
+    End Function
+
+    Private Shared Function Decrypt() As String
+        Return DrataRex.mCrypto.DB_Decrypto(Arg())
+    End Function
+
+    ''' <summary>The fields of a rubrica row, decrypted as the program reads them.</summary>
+    Private Shared Function Plain(app As AppRun, site As Site, id As Integer, ParamArray fields() As String) As String
+        Return String.Join(" ", fields.Select(Function(f)
+                                                  Environment.SetEnvironmentVariable("DRX_ARG", site.Sql("archive/obmain.mdb", "SELECT " & f & " FROM rubrica WHERE id=" & id & ";"))
+                                                  Return app.Agent.Run(AddressOf Decrypt)
+                                              End Function))
+    End Function
+
+    <Fact>
+    Public Sub AnOperatorAndACustomerAreSavedEncryptedAndTheOperatorLogsIn()
+        Dim site As Site = AlignedSite()
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.Equal("", app.Agent.Run(AddressOf NewOperatorAndCustomer))
+            Assert.Equal("Op Uno op1 pw1 2", Plain(app, site, 1, "name", "uid", "pwd", "lvl"))
+            Assert.Equal("Mario Rossi mario@example.test 0", Plain(app, site, 2, "name", "email", "lvl"))
+            Assert.DoesNotContain("op1", site.Sql("archive/obmain.mdb", "SELECT uid FROM rubrica WHERE id=1;"))
+        End Using
+        Using app As New AppRun(site.Bin)
+            Assert.True(app.Agent.WaitForm("fLic2"))
+            app.Agent.Run(AddressOf ShutLicence)
+            Assert.True(app.Agent.WaitForm("fLogin"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "op1|wrong")
+            app.Agent.Run(AddressOf TypeLogin)
+            Assert.True(app.Agent.WaitForm("MessageBoxForm"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "OK")
+            app.Agent.Run(AddressOf PressButton)
+            Assert.DoesNotContain("fMain", app.Agent.Forms())
+            Environment.SetEnvironmentVariable("DRX_ARG", "op1|pw1")
+            app.Agent.Run(AddressOf TypeLogin)
+            Assert.True(app.Agent.WaitForm("fMain", 10))
+        End Using
+    End Sub
+
+    ''' <summary>Fills the new rule with the codes and time range "eoldetail|tm1" of DRX_ARG and saves it.</summary>
+    Private Shared Function SaveRule() As String
+        If Application.OpenForms.OfType(Of DrataRex.fAtt).Count = 0 Then
+            MyProject.Forms.fMain.cmnuAtt.PerformClick()
+            Grid(34).btnNew.PerformClick()
+        End If
+        Dim a As DrataRex.fAtt = Open(Of DrataRex.fAtt)()
+        a.txtName.Text = "Chiusura"
+        a.txtObj.Text = Arg.Split("|"c)(0)
+        a.txtTM1.Text = Arg.Split("|"c)(1)
+        a.btnSave.PerformClick()
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub AnExpectedEventRuleIsSavedOnlyWithAscendingCodesAndForwardTimeRanges()
+        Dim site As Site = AlignedSite()
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            For Each bad As String In {"5;3|", "3;2000|", "3|08:00-07:00", "3|08:00", "3-4-5|"}
+                Environment.SetEnvironmentVariable("DRX_ARG", bad)
+                app.Agent.Run(AddressOf SaveRule)
+                Assert.NotEqual("Chiusura", site.Sql("archive/obmain.mdb", "SELECT txt FROM att WHERE id=1;"))
+            Next
+            Environment.SetEnvironmentVariable("DRX_ARG", "3;5-7|08:00-12:00;14:00-18:00")
+            app.Agent.Run(AddressOf SaveRule)
+            Assert.Equal("Chiusura|3;5-7|08:00-12:00;14:00-18:00", site.Sql("archive/obmain.mdb", "SELECT txt, eoldetail, tm1 FROM att WHERE id=1;"))
+        End Using
+    End Sub
+
+    Private Shared Function BinSite() As String
+        Dim g As DrataRex.fAnag = Grid(33)
+        g.GRD_RefreshData()
+        SelectRow(g)
+        g.BeginInvoke(Sub() g.btnTrash.PerformClick())
+        Return ""
+    End Function
+
+    Private Shared Function Restore() As String
+        MyProject.Forms.fMain.mnuTrash.PerformClick()
+        Dim t As DrataRex.fTrash = Open(Of DrataRex.fTrash)()
+        Dim listed As String = String.Join(",", t.lsw.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        t.lsw.Items(0).Selected = True
+        t.btnRestore.PerformClick()
+        Return listed & "|" & Grid(33).grd.Rows.Count
+    End Function
+
+    <Fact>
+    Public Sub ASiteMovedToTheBinIsListedThereAndRestored()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (1, 'Villa Rossi', 0);")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.True(app.Agent.WaitForm("fAnag"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "1")
+            Answer(app, AddressOf BinSite, "OK")
+            Assert.Equal("1", site.Sql("archive/obmain.mdb", "SELECT del FROM impianti WHERE id=1;"))
+            Assert.Equal("Villa Rossi|1", app.Agent.Run(AddressOf Restore))
+            Assert.Equal("0", site.Sql("archive/obmain.mdb", "SELECT del FROM impianti WHERE id=1;"))
+        End Using
+    End Sub
+
+    Private Shared Function OpenBackups() As String
+        MyProject.Forms.fMain.BeginInvoke(Sub() MyProject.Forms.fMain.mnuBackup.PerformClick())
+        Return ""
+    End Function
+
+    Private Shared Function BackUp() As String
+        Dim b As DrataRex.fBck = Open(Of DrataRex.fBck)()
+        b.txtFLD.Text = Arg()
+        b.Button1.PerformClick()
+        Return b.lsw.Items.Count.ToString
+    End Function
+
+    Private Shared Function RestoreBackup() As String
+        Dim b As DrataRex.fBck = Open(Of DrataRex.fBck)()
+        b.Button3.PerformClick()
+        Return DrataRex.mEnvironment.GetFieldValue("SELECT count(*) AS n FROM impianti", "n", DrataRex.mEnvironment.cnMain)
+    End Function
+
+    <Fact>
+    Public Sub ABackupOfTheArchiveIsMadeAndRestoredOverTheOpenDatabase()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (1, 'Villa Rossi', 0);")
+        Dim folder As String = Path.Combine(site.Base, "bk")
+        Directory.CreateDirectory(folder)
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            app.Agent.Run(AddressOf OpenBackups)
+            Assert.True(app.Agent.WaitForm("fBck"))
+            Environment.SetEnvironmentVariable("DRX_ARG", folder)
+            Assert.Equal("1", app.Agent.Run(AddressOf BackUp))
+            Dim copy As String = Directory.GetDirectories(folder).Single()
+            Assert.True(File.Exists(Path.Combine(copy, "obmain.mdb")))
+            site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (2, 'Casa Bianchi', 0);")
+            Assert.Equal("1", app.Agent.Run(AddressOf RestoreBackup))
+            Assert.Equal("1", site.Sql("archive/obmain.mdb", "SELECT count(*) FROM impianti;"))
+        End Using
+    End Sub
+
+End Class
