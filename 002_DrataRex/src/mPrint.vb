@@ -12,6 +12,7 @@ Module mPrint
     Public Const cVB = 113.2                    'Distanza compensatoria mm Body PrintDocument verticale
     Public Const cHB = 56.6                     'Distanza compensatoria mm Body PrintDocument orizzntale
 
+    Private ReadOnly fontsOnMono As Boolean = MonoFonts.Register()
     Public fHdr As New XFont("AxFt01", 14, XFontStyle.Bold)
     Public fFtr As New XFont("AxFt01", 7, XFontStyle.Regular)
     Public fBody As New XFont("AxFt01", 9, XFontStyle.Regular)

@@ -1,8 +1,8 @@
 Imports DrataRex.My
 
 ''' <summary>
-''' Jobs 2, 3, 5 and 7 of the registries: customers and operators (fUsr), expected-event rules
-''' (fAtt), the bin (fTrash) and backups (fBck), each through its menu item's and buttons' handlers.
+''' Jobs 2, 3, 5, 7 and 8 of the registries: customers and operators (fUsr), expected-event rules
+''' (fAtt), the bin (fTrash), backups (fBck) and the PDF list, each through its menu item's and buttons' handlers.
 ''' </summary>
 Public Class RegistryTests
 
@@ -161,6 +161,43 @@ Public Class RegistryTests
             site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (2, 'Casa Bianchi', 0);")
             Assert.Equal("1", app.Agent.Run(AddressOf RestoreBackup))
             Assert.Equal("1", site.Sql("archive/obmain.mdb", "SELECT count(*) FROM impianti;"))
+        End Using
+    End Sub
+
+    Private Shared Function ExportPdf() As String
+        Dim g As DrataRex.fAnag = Grid(33)
+        g.FBD.SelectedPath = Arg()
+        g.BeginInvoke(Sub() g.mnuPDF.PerformClick())
+        Return ""
+    End Function
+
+    Private Shared Function PressOK() As String
+        Dim f As Form = Application.OpenForms.Cast(Of Form).Last(Function(x) x.GetType().Name = "DialogForm")
+        f.AcceptButton.PerformClick()
+        Return ""
+    End Function
+
+    ''' <summary>Job 8: the list's rows go to "&lt;caption&gt;.pdf" in the chosen folder.</summary>
+    <Fact>
+    Public Sub TheSiteListGoesToAPdfFile()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, code, del) VALUES (1, 'Villa Rossi', '000123', 0), (2, 'Casa Bianchi', '000456', 0);")
+        Dim folder As String = Path.Combine(site.Base, "pdf")
+        Directory.CreateDirectory(folder)
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.True(app.Agent.WaitForm("fAnag"))
+            Environment.SetEnvironmentVariable("DRX_ARG", folder)
+            app.Agent.Run(AddressOf ExportPdf)
+            Assert.True(app.Agent.WaitForm("DialogForm"))
+            Assert.Equal("", app.Agent.Run(AddressOf PressOK))
+            app.Agent.Run(AddressOf Arg)
+            Dim pdf As String = Directory.GetFiles(folder, "*.pdf").Single()
+            Assert.StartsWith("%PDF", File.ReadAllText(pdf).Substring(0, 4))
+            Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim text As String = p.StandardOutput.ReadToEnd()
+            Assert.Contains("Villa Rossi", text)
+            Assert.Contains("000456", text)
         End Using
     End Sub
 
