@@ -201,4 +201,41 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function RenameImage() As String
+        MyProject.Forms.fMain.mnuImages.PerformClick()
+        Dim f As DrataRex.fImgList = Open(Of DrataRex.fImgList)()
+        Dim it As ListViewItem = f.lsw.Items("-1")
+        it.Selected = True
+        f.lsw.FocusedItem = it
+        f.cmnuRename.PerformClick()
+        ' The user's typing ends the label edit: the list view raises AfterLabelEdit.
+        f.lsw.GetType().GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.lsw, {New LabelEditEventArgs(it.Index, "Sirena 2")})
+        Return it.Text
+    End Function
+
+    Private Shared Function DeleteImage() As String
+        Dim f As DrataRex.fImgList = Open(Of DrataRex.fImgList)()
+        f.BeginInvoke(Sub() f.btnDel.PerformClick())
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub AnImageOfTheLibraryIsRenamedAndDeletedWithItsFile()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO img (id, img, txt, mw, cpy) VALUES (-1, 'sirena.png', 'Sirena', 1, 'AX');")
+        Dim png As String = Path.Combine(site.Base, "sys", "mw", "images", "sirena.png")
+        Directory.CreateDirectory(Path.GetDirectoryName(png))
+        Using b As New Drawing.Bitmap(16, 16)
+            b.Save(png, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.Equal("Sirena 2", app.Agent.Run(AddressOf RenameImage))
+            Assert.Equal("Sirena 2", site.Sql("archive/obmain.mdb", "SELECT txt FROM img WHERE id=-1;"))
+            Answer(app, AddressOf DeleteImage, "OK")
+            Assert.Equal("0", site.Sql("archive/obmain.mdb", "SELECT count(*) FROM img WHERE id=-1;"))
+            Assert.False(File.Exists(png))
+        End Using
+    End Sub
+
 End Class
