@@ -238,4 +238,30 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function SaveModem() As String
+        ' mnuMdm is disabled and hidden by the designer: the list opens as its handler opens it.
+        DrataRex.mMain.OpenAnag(DrataRex.mEnvironment.cnMain, DrataRex.mMain.GetSQL(37, 0), 37, MyProject.Forms.fMain)
+        Grid(37).btnNew.PerformClick()
+        Dim m As DrataRex.fMdm = Open(Of DrataRex.fMdm)()
+        m.txtName.Text = "GSM-1"
+        m.txtMDM.Text = "ATZ"
+        m.btnSave.PerformClick()
+        m.Close()
+        MyProject.Forms.fMain.ProtocolloCONTACTIDToolStripMenuItem.PerformClick()
+        Dim g As DrataRex.fAnag = Grid(50)
+        Dim n As Integer = g.grd.Rows.Count
+        g.btnNew.PerformClick()
+        Return Grid(37).grd.Rows.Count & "|" & n & "|" & g.grd.Rows.Count
+    End Function
+
+    <Fact>
+    Public Sub AModemProfileIsSavedAndTheEventCodeListStaysReadOnly()
+        Dim site As Site = AlignedSite()
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.Equal("1|0|0", app.Agent.Run(AddressOf SaveModem))
+            Assert.Equal("-1|GSM-1|ATZ", site.Sql("archive/obmain.mdb", "SELECT id, txt, mdm FROM mdm;"))
+        End Using
+    End Sub
+
 End Class
