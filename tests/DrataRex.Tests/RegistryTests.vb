@@ -264,4 +264,35 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function DeleteDocument() As String
+        MyProject.Forms.fMain.mnuTrash2.PerformClick()
+        MyProject.Forms.fMain.cmnuCust.PerformClick()
+        Dim g As DrataRex.fAnag = Grid(32)
+        SelectRow(g)
+        g.btnEdit.PerformClick()
+        Dim u As DrataRex.fUsr = Open(Of DrataRex.fUsr)()
+        u.mnuView2.PerformClick()
+        u.lsw.Items.Cast(Of ListViewItem).Single(Function(i) i.Name = "contratto.pdf").Selected = True
+        u.BeginInvoke(Sub() u.btnDel.PerformClick())
+        Return ""
+    End Function
+
+    ''' <summary>Job 9: with the bin off, fUsr's Delete deletes the document for good.</summary>
+    <Fact>
+    Public Sub WithTheBinOffACustomerDocumentIsDeleted()
+        Dim site As Site = AlignedSite()
+        Dim doc As String = Path.Combine(site.Base, "archive", "usr", "7", "contratto.pdf")
+        Directory.CreateDirectory(Path.GetDirectoryName(doc))
+        File.WriteAllText(doc, "%PDF")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Environment.SetEnvironmentVariable("DRX_ARG", "Mario Rossi")
+            site.Sql("archive/obmain.mdb", "INSERT INTO rubrica (id, name, lvl, del) VALUES (7, '" & app.Agent.Run(AddressOf Crypt) & "', '" & app.Agent.Run(AddressOf CryptZero) & "', 0);")
+            Environment.SetEnvironmentVariable("DRX_ARG", "7")
+            Answer(app, AddressOf DeleteDocument, "OK")
+            Assert.False(File.Exists(doc))
+            Assert.Empty(Directory.GetFiles(Path.Combine(site.Base, "archive", "usr"), "*", SearchOption.AllDirectories))
+        End Using
+    End Sub
+
 End Class
