@@ -295,4 +295,46 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function ExportSite() As String
+        Dim g As DrataRex.fAnag = Grid(33)
+        g.GRD_RefreshData()
+        SelectRow(g)
+        g.BeginInvoke(Sub() g.cmnuExport.PerformClick())
+        Return ""
+    End Function
+
+    ''' <summary>In the panel archive (fBck2), ticks the folder DRX_ARG and presses Import.</summary>
+    Private Shared Function ImportSite() As String
+        Dim b As DrataRex.fBck2 = Open(Of DrataRex.fBck2)()
+        b.trw.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = Arg()).Checked = True
+        b.BeginInvoke(Sub() b.ToolStripButton7.PerformClick())
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub ASiteGoesToThePanelArchiveAndComesBackAsANewSite()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (1, 'Villa Rossi', 0);")
+        Directory.CreateDirectory(Path.Combine(site.Base, "archive", "pnl", "1"))
+        File.WriteAllText(Path.Combine(site.Base, "archive", "pnl", "1", "casa.prg"), "x")
+        Dim sync As String = Path.Combine(site.Base, "sync")
+        Directory.CreateDirectory(sync)
+        File.WriteAllText(Path.Combine(site.Base, "sys", "cfg", "_cfgbck"), DravoTec.Functions.DB_Crypto(Path.Combine(site.Base, "backup") & "|" & sync))
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.True(app.Agent.WaitForm("fAnag"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "1")
+            app.Agent.Run(AddressOf ExportSite)
+            Assert.True(app.Agent.WaitForm("DialogForm"))
+            app.Agent.Run(AddressOf PressOK)
+            Assert.True(app.Agent.WaitForm("fBck2"))
+            Assert.Equal("x", File.ReadAllText(Path.Combine(sync, "Villa Rossi", "casa.prg")))
+            site.Sql("archive/obmain.mdb", "UPDATE impianti SET name='Casa Bianchi' WHERE id=1;")
+            Environment.SetEnvironmentVariable("DRX_ARG", "Villa Rossi")
+            Answer(app, AddressOf ImportSite, "OK")
+            Assert.Equal("2|Villa Rossi", site.Sql("archive/obmain.mdb", "SELECT id, name FROM impianti WHERE id=2;"))
+            Assert.Equal("x", File.ReadAllText(Path.Combine(site.Base, "archive", "pnl", "2", "casa.prg")))
+        End Using
+    End Sub
+
 End Class
