@@ -210,7 +210,7 @@ Partial Public Class fPnl
     End If
   End Sub
 
-  Private Sub lsw_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs)
+  Private Sub lsw_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs) Handles lsw.ItemSelectionChanged
     If lsw.SelectedItems.Count <> 1 Then
       cmnuFav.Enabled = False
     Else

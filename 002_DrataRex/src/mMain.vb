@@ -824,8 +824,9 @@ Module mMain
                     Dim sKey As String = MsgBox(GetTXT(816, cnMain), MsgBoxStyle.OkOnly, myCfg.SoftwareName).ToString.ToLower
                 End If
             Case Else 'Esegue un programma esterno
-                ' Other extensions open with the program Windows associates with them.
-                System.Diagnostics.Process.Start(sPath)
+                ' Other extensions open with the program Windows associates with them (under Mono,
+                ' which opens no document by itself, through xdg-open).
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then System.Diagnostics.Process.Start(sPath) Else System.Diagnostics.Process.Start("xdg-open", """" & sPath & """")
         End Select
         Cursor.Current = Cursors.Default
     End Sub

@@ -192,6 +192,11 @@ Public Class RegistryTests
             Assert.True(app.Agent.WaitForm("DialogForm"))
             Assert.Equal("", app.Agent.Run(AddressOf PressOK))
             app.Agent.Run(AddressOf Arg)
+            For i As Integer = 1 To 100
+                If Directory.GetFiles(folder, "*.pdf").Any() Then Exit For
+                Threading.Thread.Sleep(200)
+            Next
+            Assert.False(app.Agent.WaitForm("MessageBoxForm", 3), "an error box came")
             Dim pdf As String = Directory.GetFiles(folder, "*.pdf").Single()
             Assert.StartsWith("%PDF", File.ReadAllText(pdf).Substring(0, 4))
             Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
