@@ -342,4 +342,82 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function SaveCode() As String
+        Dim g As DrataRex.fAnag = Grid(33)
+        g.GRD_RefreshData()
+        SelectRow(g)
+        g.btnEdit.PerformClick()
+        Dim p As DrataRex.fPnl = Open(Of DrataRex.fPnl)()
+        p.txtCode.Text = "000123"
+        p.btnSave.PerformClick()
+        Return p.txtCode.Text
+    End Function
+
+    ''' <summary>A code that another site holds is blanked on save.</summary>
+    <Fact>
+    Public Sub ADuplicateSiteCodeIsNotSaved()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, code, del) VALUES (1, 'Villa Rossi', '000123', 0), (2, 'Casa Bianchi', '000456', 0);")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.True(app.Agent.WaitForm("fAnag"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "2")
+            Assert.Equal("", app.Agent.Run(AddressOf SaveCode))
+            Assert.Equal("000123|", site.Sql("archive/obmain.mdb", "SELECT group_concat(code, '|') FROM impianti;"))
+        End Using
+    End Sub
+
+    Private Shared Function Operators() As String
+        MyProject.Forms.fMain.mnuOper.PerformClick()
+        Return String.Join(",", Grid(30).grd.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value.ToString).OrderBy(Function(x) x))
+    End Function
+
+    ''' <summary>An operator below Administrator sees only its own row in the operator list.</summary>
+    <Fact>
+    Public Sub AnOperatorSeesOnlyItsOwnRowAndAnAdministratorAll()
+        Dim site As Site = AlignedSite()
+        Dim c As Func(Of String, String) = AddressOf DravoTec.Functions.DB_Crypto
+        site.Sql("archive/obmain.mdb", "INSERT INTO rubrica (id, name, uid, pwd, lvl, del) VALUES (1, '" & c("Capo") & "', '" & c("adm") & "', '" & c("pw0") & "', '" & c("2") & "', 0), (2, '" & c("Op Due") & "', '" & c("op2") & "', '" & c("pw2") & "', '" & c("1") & "', 0);")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app, "op2", "pw2"))
+            Assert.Equal("2", app.Agent.Run(AddressOf Operators))
+        End Using
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app, "adm", "pw0"))
+            Assert.Equal("1,2", app.Agent.Run(AddressOf Operators))
+        End Using
+    End Sub
+
+    Private Shared Function BinDocument() As String
+        Dim g As DrataRex.fAnag = Grid(33)
+        g.GRD_RefreshData()
+        SelectRow(g)
+        g.btnEdit.PerformClick()
+        Dim p As DrataRex.fPnl = Open(Of DrataRex.fPnl)()
+        p.mnuView2.PerformClick()
+        p.lsw.Items("a.pdf").Selected = True
+        p.BeginInvoke(Sub() p.btnTrash.PerformClick())
+        Return ""
+    End Function
+
+    ''' <summary>Jobs 1 and 5: a site document goes to the bin and comes back.</summary>
+    <Fact>
+    Public Sub ASiteDocumentMovedToTheBinIsRestored()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (1, 'Villa Rossi', 0);")
+        Dim doc As String = Path.Combine(site.Base, "archive", "pnl", "1", "a.pdf")
+        Directory.CreateDirectory(Path.GetDirectoryName(doc))
+        File.WriteAllText(doc, "%PDF")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.True(app.Agent.WaitForm("fAnag"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "1")
+            Answer(app, AddressOf BinDocument, "OK")
+            Assert.True(File.Exists(Path.Combine(site.Base, "archive", "pnl", "recycled", "[1]a.pdf")))
+            Assert.False(File.Exists(doc))
+            Assert.Equal("villa rossi \ a.pdf|1", app.Agent.Run(AddressOf Restore))
+            Assert.True(File.Exists(doc))
+        End Using
+    End Sub
+
 End Class
