@@ -281,9 +281,10 @@ Partial Public Class fAtt
             For i As Integer = 0 To lswPnl.Items.Count - 1
                 If Not lswPnl.Items.Item(i).Selected Then s &= lswPnl.Items.Item(i).Name & "|"
             Next
-            ' The panel list is stored without enclosing pipes. With A, B and C and B selected,
-            ' this gives "A|C". With all removed it gives "".
-            If s.Length > 0 Then s = Microsoft.VisualBasic.Left(s, s.Length - 1)
+            ' The panel list keeps its enclosing pipes, as MergeValues writes it and fPnl finds a site
+            ' in it (LIKE '%|id|%'). With A, B and C and B selected, this gives "|A|C|". With all
+            ' removed it gives "".
+            If s.Length > 0 Then s = "|" & s
             txtPnl.Text = s
         End Sub
 

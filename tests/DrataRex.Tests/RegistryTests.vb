@@ -420,4 +420,29 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function UnlinkSite() As String
+        MyProject.Forms.fMain.cmnuAtt.PerformClick()
+        Dim g As DrataRex.fAnag = Grid(34)
+        SelectRow(g)
+        g.btnEdit.PerformClick()
+        Dim a As DrataRex.fAtt = Open(Of DrataRex.fAtt)()
+        a.lswPnl.Items("2").Selected = True
+        a.btnPnlDel.PerformClick()
+        a.btnSave.PerformClick()
+        Return String.Join(",", a.lswPnl.Items.Cast(Of ListViewItem).Select(Function(i) i.Name))
+    End Function
+
+    ''' <summary>A site unlinked in fAtt leaves the others where fPnl finds them.</summary>
+    <Fact>
+    Public Sub ASiteUnlinkedFromARuleLeavesTheOthersLinked()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, code, del) VALUES (1, 'A', '01', 0), (2, 'B', '02', 0), (3, 'C', '03', 0); INSERT INTO att (id, del, txt, pnl) VALUES (4, 0, 'Chiusura', '|1|2|3|');")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Environment.SetEnvironmentVariable("DRX_ARG", "4")
+            Assert.Equal("1,3", app.Agent.Run(AddressOf UnlinkSite))
+            Assert.Equal("|1|3|", site.Sql("archive/obmain.mdb", "SELECT pnl FROM att WHERE id=4;"))
+        End Using
+    End Sub
+
 End Class
