@@ -144,7 +144,9 @@ Public Class fTrash
                         ' A file already gone is skipped and its item stays listed.
                         If Not File.Exists(anItemDirectory) Then Continue For
                         ' Sends the file to the Windows recycle bin and shows only error dialogs.
-                        My.Computer.FileSystem.DeleteFile(anItemDirectory, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                        ' (FileIO.FileSystem's own DeleteFile: Mono's My.Computer.FileSystem.DeleteFile with
+                        ' these options looks for a folder.)
+                        FileIO.FileSystem.DeleteFile(anItemDirectory, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                         lsw.Items.Remove(lsw.SelectedItems(k))
                     Catch ex As Exception
                     End Try

@@ -445,4 +445,34 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function EmptyBin() As String
+        MyProject.Forms.fMain.mnuTrash.PerformClick()
+        Dim t As DrataRex.fTrash = Open(Of DrataRex.fTrash)()
+        t.BeginInvoke(Sub() t.btnErase.PerformClick())
+        Return ""
+    End Function
+
+    Private Shared Function BinCount() As String
+        Return Open(Of DrataRex.fTrash)().lsw.Items.Count.ToString
+    End Function
+
+    ''' <summary>Job 5: emptying the bin deletes the binned site with its folder and the binned file.</summary>
+    <Fact>
+    Public Sub EmptyingTheBinDeletesItsSitesAndFiles()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (1, 'Villa Rossi', 1), (2, 'Casa Bianchi', 0);")
+        Dim pnl As String = Path.Combine(site.Base, "archive", "pnl")
+        Directory.CreateDirectory(Path.Combine(pnl, "1"))
+        Directory.CreateDirectory(Path.Combine(pnl, "recycled"))
+        File.WriteAllText(Path.Combine(pnl, "recycled", "[2]a.pdf"), "%PDF")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Answer(app, AddressOf EmptyBin, "OK")
+            Assert.Equal("0", app.Agent.Run(AddressOf BinCount))
+            Assert.Equal("2", site.Sql("archive/obmain.mdb", "SELECT group_concat(id) FROM impianti;"))
+            Assert.False(Directory.Exists(Path.Combine(pnl, "1")))
+            Assert.Empty(Directory.GetFiles(Path.Combine(pnl, "recycled")))
+        End Using
+    End Sub
+
 End Class
