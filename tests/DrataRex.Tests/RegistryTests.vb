@@ -475,4 +475,40 @@ Public Class RegistryTests
         End Using
     End Sub
 
+    Private Shared Function CopyAndRenameDocument() As String
+        Dim g As DrataRex.fAnag = Grid(33)
+        g.GRD_RefreshData()
+        SelectRow(g)
+        g.btnEdit.PerformClick()
+        Dim p As DrataRex.fPnl = Open(Of DrataRex.fPnl)()
+        p.mnuView2.PerformClick()
+        Dim it As ListViewItem = p.lsw.Items("a.pdf")
+        it.Selected = True
+        p.lsw.FocusedItem = it
+        p.btnCopy.PerformClick()
+        p.lsw.SelectedItems.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Selected = False)
+        it.Selected = True
+        p.cmnuRen.PerformClick()
+        ' The user's typing ends the label edit: the list view raises AfterLabelEdit.
+        p.lsw.GetType().GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(p.lsw, {New LabelEditEventArgs(it.Index, "b.pdf")})
+        Return String.Join(",", p.lsw.Items.Cast(Of ListViewItem).Select(Function(i) i.Name).OrderBy(Function(x) x))
+    End Function
+
+    ''' <summary>Job 1: a site document is copied and renamed on disk.</summary>
+    <Fact>
+    Public Sub ASiteDocumentIsCopiedAndRenamed()
+        Dim site As Site = AlignedSite()
+        site.Sql("archive/obmain.mdb", "INSERT INTO impianti (id, name, del) VALUES (1, 'Villa Rossi', 0);")
+        Dim dir As String = Path.Combine(site.Base, "archive", "pnl", "1")
+        Directory.CreateDirectory(dir)
+        File.WriteAllText(Path.Combine(dir, "a.pdf"), "%PDF")
+        Using app As New AppRun(site.Bin)
+            Assert.True(SignIn(app))
+            Assert.True(app.Agent.WaitForm("fAnag"))
+            Environment.SetEnvironmentVariable("DRX_ARG", "1")
+            Assert.Equal("a (2).pdf,b.pdf", app.Agent.Run(AddressOf CopyAndRenameDocument))
+            Assert.Equal({"a (2).pdf", "b.pdf"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(x) x).ToArray())
+        End Using
+    End Sub
+
 End Class
