@@ -126,7 +126,7 @@ Partial Public Class fPnl
         End If
       Next
     ElseIf tbs.SelectedTab Is tbs.TabPages("tabatt") Then
-      mnuEdit.DropDown = Nothing
+      mnuEdit.DropDown = New ToolStripDropDownMenu() ' no drop-down: Mono throws on Nothing
       mnuView3.Checked = True
     End If
   End Sub
@@ -210,7 +210,7 @@ Partial Public Class fPnl
     End If
   End Sub
 
-  Private Sub lsw_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs)
+  Private Sub lsw_ItemSelectionChanged(sender As Object, e As ListViewItemSelectionChangedEventArgs) Handles lsw.ItemSelectionChanged
     If lsw.SelectedItems.Count <> 1 Then
       cmnuFav.Enabled = False
     Else

@@ -92,7 +92,9 @@ Module mCommon
     End Enum
 
     Public Enum eUserLavel
-        NOTVALID = -1
+        ' A new operator's level: fUsr shows rubrica.lvl as cmbLvl index lvl-1 (1 Operator, 2
+        ' Administrator), and the operator list (GetSQL 30) shows lvl<>0, so it is the lowest, 1.
+        NOTVALID = 1
         INSTALLER = 0
     End Enum
 
@@ -115,7 +117,7 @@ Module mCommon
     ''' Codes for OpenUsr/OpenAnag/GetSQL.
     ''' </summary>
     Public Enum AnagWhat
-        Impianti_EOL = 2
+        Impianti_EOL = 34 ' fPnl's picker of expected events: the att ids that LSW_LoadATT reads
         Customers = 32
     End Enum
 
