@@ -323,4 +323,115 @@ Public Class SettingsTests
         End Try
     End Sub
 
+    ''' <summary>Ctrl+F1 in fLic2, as its KeyDown takes it (it opens fLic modally, so it is posted).</summary>
+    Private Shared Function PressCtrlF1() As String
+        Dim f As DrataRex.fLic2 = Application.OpenForms.OfType(Of DrataRex.fLic2).First()
+        Dim m As MethodInfo = GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+        f.BeginInvoke(Sub() m.Invoke(f, {New KeyEventArgs(Keys.F1 Or Keys.Control)}))
+        Return ""
+    End Function
+
+    ''' <summary>Sets what fLic's CD-code check would have set for a valid code; gives the user code shown.</summary>
+    Private Shared Function BehindCdCheck() As String
+        Dim f As DrataRex.fLic = Application.OpenForms.OfType(Of DrataRex.fLic).First()
+        f.pic1.Tag = ""
+        f.btnSend.Visible = True
+        Return f.txt2.Text
+    End Function
+
+    <Fact>
+    Public Sub TheLicenceScreensShowTheRefusalAndMailTheActivationRequest()
+        Dim cloud As New Stubs.CloudService()
+        cloud.Start()
+        Dim site As New Site()
+        Try
+            Using smtp As New Smtp()
+                WriteCfg(site, "_cfgcloud", "|||PC|0A0B0C0D0E0F|0|" & cloud.Url & "|")
+                WriteCfg(site, "_cfgmailing", "Centrale|noreply@example.test|127.0.0.1|" & smtp.Port & "|1|user|secret|0|0|0")
+                Using app As New AppRun(site.Bin)
+                    WaitFor(app, "fCfgLng")
+                    Assert.True(Until(Function() app.Agent.Run(AddressOf ChooseLanguage) = ""))
+                    WaitFor(app, "fLic2")
+                    FillIn(app, "fLic2.txtUID=rossi@example.test", "fLic2.txtPWD=pw", "fLic2.txtSwCode=ABCDE-FGHIJ-KLMNO-PQR", "fLic2.txtDealer=Rivenditore")
+                    ClickOn(app, "fLic2.btnOK")
+                    Assert.Equal("The user credentials were incorrect.", MessageShown(app))
+                    Assert.Equal({"/academy/service/v1/oauth/token"}, cloud.Refused)
+
+                    app.Agent.Run(AddressOf PressCtrlF1)
+                    WaitFor(app, "fLic")
+                    FillIn(app, "fLic.txtF1=Rossi", "fLic.txtF2=Rossi Sicurezza", "fLic.txtF3=Via Roma 1", "fLic.txtF4=Milano", "fLic.txtF5=0212345", "fLic.txtF6=rossi@example.test", "fLic.txt1=ABCDE-FGHIJ-KLMNO-PQR")
+                    Dim userCode As String = app.Agent.Run(AddressOf BehindCdCheck)
+                    Assert.Matches("^[0-9]+$", userCode)
+                    ClickOn(app, "fLic.btnSend")
+                    Assert.Equal(Text(app, 539), MessageShown(app))
+                    Assert.Contains("Subject: RICHIESTA ATTIVAZIONE OBERONX", smtp.Mails)
+                    Assert.Contains(userCode, smtp.Mails)
+                    Assert.Equal({"ABCDE-FGHIJ-KLMNO-PQR", userCode, ""}, File.ReadAllLines(Path.Combine(site.Base, "sys", "cfg", "_lic")).Take(3))
+                End Using
+            End Using
+            Assert.False(File.Exists(Path.Combine(site.Base, "sys", "cfg", "_lic2")))
+        Finally
+            cloud.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextToSpeechSpeaksTheSentenceWithTheChosenVoice()
+        Dim wav As String = Path.Combine(Path.GetTempPath(), "SpeechSynthesizer.wav")
+        File.Delete(wav)
+        Using app As AppRun = Start(New Site())
+            ClickOn(app, "fMain.mnuCfgTTS")
+            WaitFor(app, "fCfgTTS")
+            Assert.Equal("True", Value(app, "fCfgTTS.btnAudio.Enabled"))
+            FillIn(app, "fCfgTTS.txt=Allarme zona uno")
+            ClickOn(app, "fCfgTTS.btnAudio")
+            Assert.True(Until(Function() File.Exists(wav) AndAlso Value(app, "fCfgTTS.btnAudio.Enabled") = "True"))
+            Assert.True(New FileInfo(wav).Length > 10000)
+        End Using
+    End Sub
+
+    ''' <summary>Clicks the language DRX_LANG in fMain's language menu.</summary>
+    Private Shared Function ChooseMenuLanguage() As String
+        Dim item As ToolStripItem = MyProject.Forms.fMain.mnuLang.DropDownItems.Cast(Of ToolStripItem).First(Function(x) CStr(x.Tag) = Env("LANG"))
+        MyProject.Forms.fMain.BeginInvoke(Sub() item.PerformClick())
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub TheChosenLanguageIsImportedAndTheScreensTakeItsTexts()
+        Dim site As New Site()
+        Dim cfg As String = Path.Combine(site.Base, "sys", "cfg")
+        File.AppendAllText(Path.Combine(cfg, "lang.txt"), vbCrLf & "02|English")
+        File.WriteAllLines(Path.Combine(cfg, "02.txt"), File.ReadAllLines(Path.Combine(cfg, "01.txt")).Select(Function(l) If(l.StartsWith("0006 "), "0006 About", l)))
+        ' The first start takes the second language of the picker, English.
+        Using app As AppRun = Start(site)
+            Assert.Equal("About", Text(app, 6))
+            Assert.Equal("About", Value(app, "fMain.mnuInfoSW.Text"))
+            SetEnv("LANG", "01")
+            app.Agent.Run(AddressOf ChooseMenuLanguage)
+            Assert.True(Until(Function() Value(app, "fMain.mnuInfoSW.Text") = "Informazioni su"))
+            Assert.Equal("Informazioni su", Text(app, 6))
+            WaitFor(app, "fAnag")
+        End Using
+        Assert.Equal("1", ReadCfg(site, "_cfglanguage").Trim("|"c))
+    End Sub
+
+    <Fact>
+    Public Sub TheLayoutIsSavedAndReadBack()
+        Dim site As New Site()
+        Using app As AppRun = Start(site)
+            ClickOn(app, "fMain.mnuCfgLayout")
+            WaitFor(app, "fCfgLayout")
+            Assert.Equal("ax_hdr.jpg", Value(app, "fCfgLayout.txtHdr.Text"))
+            FillIn(app, "fCfgLayout.txtHdr=rossi.jpg", "fCfgLayout.txtSign=Rossi Sicurezza\nwww.rossi.example", "fCfgLayout.txtLink=http://www.rossi.example")
+            ClickOn(app, "fCfgLayout.btnOK")
+            Assert.True(Until(Function() Not app.Agent.Forms().Contains("fCfgLayout")))
+            Assert.Equal("rossi.jpg|Rossi Sicurezza" & vbCrLf & "www.rossi.example|ax_logo.bmp|http://www.rossi.example", ReadCfg(site, "_cfglayout"))
+
+            ClickOn(app, "fMain.mnuCfgLayout")
+            WaitFor(app, "fCfgLayout")
+            Assert.Equal("Rossi Sicurezza" & vbCrLf & "www.rossi.example", Value(app, "fCfgLayout.txtSign.Text"))
+        End Using
+    End Sub
+
 End Class
