@@ -339,6 +339,11 @@ Public Class SettingsTests
         Return f.txt2.Text
     End Function
 
+    Private Shared Function CloseLic() As String
+        Application.OpenForms.OfType(Of DrataRex.fLic).First().Close()
+        Return ""
+    End Function
+
     <Fact>
     Public Sub TheLicenceScreensShowTheRefusalAndMailTheActivationRequest()
         Dim cloud As New Stubs.CloudService()
@@ -367,6 +372,9 @@ Public Class SettingsTests
                     Assert.Contains("Subject: RICHIESTA ATTIVAZIONE OBERONX", smtp.Mails)
                     Assert.Contains(userCode, smtp.Mails)
                     Assert.Equal({"ABCDE-FGHIJ-KLMNO-PQR", userCode, ""}, File.ReadAllLines(Path.Combine(site.Base, "sys", "cfg", "_lic")).Take(3))
+                    ' Closing fLic ends fLic2 too, and the start goes on to the login.
+                    app.Agent.Run(AddressOf CloseLic)
+                    WaitFor(app, "fLogin")
                 End Using
             End Using
             Assert.False(File.Exists(Path.Combine(site.Base, "sys", "cfg", "_lic2")))
