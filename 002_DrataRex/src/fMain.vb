@@ -555,7 +555,8 @@ Public Class fMain
         ' exist gives message 2044.
         If s.Length = 0 Then Exit Sub
         If IO.File.Exists(s) = True Then
-            System.Diagnostics.Process.Start(s)
+            ' Mono opens no document by itself: xdg-open (xdg-utils) opens it in the desktop's viewer.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then System.Diagnostics.Process.Start(s) Else System.Diagnostics.Process.Start("xdg-open", """" & s & """")
         Else
             MsgBox(GetTXT(2044, cnMain), MsgBoxStyle.Information, myCfg.SoftwareName)
         End If

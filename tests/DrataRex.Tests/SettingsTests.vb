@@ -442,4 +442,101 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A stand-in xdg-open first on the PATH, which notes what it was asked to open (the code opens
+    ''' addresses and manuals through it off Windows); Opened is what it noted.
+    ''' </summary>
+    Private Class XdgOpen
+        Implements IDisposable
+        Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "xdg" & Guid.NewGuid().ToString("N"))
+        Private ReadOnly oldPath As String = Environment.GetEnvironmentVariable("PATH")
+
+        Public Sub New()
+            Directory.CreateDirectory(dir)
+            File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & dir & "/opened""" & vbLf)
+            Process.Start("chmod", "+x """ & Path.Combine(dir, "xdg-open") & """").WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", dir & ":" & oldPath)
+        End Sub
+
+        Public ReadOnly Property Opened As String
+            Get
+                Return If(File.Exists(Path.Combine(dir, "opened")), File.ReadAllText(Path.Combine(dir, "opened")), "")
+            End Get
+        End Property
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Environment.SetEnvironmentVariable("PATH", oldPath)
+        End Sub
+    End Class
+
+    ''' <summary>Opens the site's test.prg as fPnl does, so that fPrg is the active window.</summary>
+    Private Shared Function OpenPrg() As String
+        DrataRex.mMain.OpenFile(DrataRex.mEnvironment.myCpy, Path.Combine(DrataRex.mEnvironment.myCfg.DirDataPanel, "12", "test.prg"), MyProject.Forms.fMain)
+        Return ""
+    End Function
+
+    ''' <summary>Clicks the link label DRX_CLICK as a user does (posted, like Click).</summary>
+    Private Shared Function ClickLink() As String
+        Dim l As LinkLabel = CType(Member(Env("CLICK")), LinkLabel)
+        Dim m As MethodInfo = GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance)
+        l.BeginInvoke(Sub() m.Invoke(l, {New LinkLabelLinkClickedEventArgs(l.Links(0))}))
+        Return ""
+    End Function
+
+    <Fact>
+    Public Sub AboutHelpAndWebsiteOpenAsTheCodeSays()
+        Dim site As New Site()
+        Directory.CreateDirectory(Path.Combine(site.Base, "archive", "pnl", "12"))
+        File.Copy(Path.Combine(site.Base, "sys", "24.prg"), Path.Combine(site.Base, "archive", "pnl", "12", "test.prg"))
+        site.Sql("sys/obsys.mdb", "UPDATE pnl SET hlp='m24.pdf' WHERE id=24;")
+        Using xdg As New XdgOpen(), app As AppRun = Start(site)
+            ClickOn(app, "fMain.mnuInfoSW")
+            WaitFor(app, "fAbout")
+            ' A demo version: the licence link stands where the licence data would be.
+            Assert.Equal(Text(app, 139), Value(app, "fAbout.lnkLic.Text"))
+            SetEnv("CLICK", "fAbout.lnkLic")
+            app.Agent.Run(AddressOf ClickLink)
+            WaitFor(app, "fLic2")
+
+            ClickOn(app, "fMain.mnuWeb")
+            Assert.True(Until(Function() xdg.Opened <> ""))
+            Assert.StartsWith("http", xdg.Opened)
+
+            app.Agent.Run(AddressOf OpenPrg)
+            WaitFor(app, "fPrg")
+            ClickOn(app, "fMain.mnuHelp")
+            Assert.Equal(Text(app, 2044), MessageShown(app))
+            Directory.CreateDirectory(Path.Combine(site.Base, "sys", "manuals"))
+            File.WriteAllText(Path.Combine(site.Base, "sys", "manuals", "m24.pdf"), "%PDF-1.4")
+            ClickOn(app, "fMain.mnuHelp")
+            Assert.True(Until(Function() xdg.Opened.Contains("m24.pdf")))
+        End Using
+    End Sub
+
+    Private Shared Function MdiBounds() As String
+        Return String.Join(";", MyProject.Forms.fMain.MdiChildren.Select(Function(c) c.Left & "," & c.Top))
+    End Function
+
+    <Fact>
+    Public Sub WindowsAreArrangedAndClosedAndTheBinIsSwitchedOff()
+        Dim site As New Site()
+        Using app As AppRun = Start(site)
+            WaitFor(app, "fAnag")
+            ClickOn(app, "fMain.ddCust")
+            Assert.True(Until(Function() app.Agent.Run(AddressOf MdiBounds).Split(";"c).Length = 2))
+            ClickOn(app, "fMain.mnuWinVert")
+            Assert.True(Until(Function()
+                                  Dim b() As String = app.Agent.Run(AddressOf MdiBounds).Split(";"c)
+                                  Return b(0).Split(","c)(1) = b(1).Split(","c)(1) AndAlso b(0).Split(","c)(0) <> b(1).Split(","c)(0)
+                              End Function), app.Agent.Run(AddressOf MdiBounds))
+            ClickOn(app, "fMain.mnuCloseMdiChild")
+            Assert.True(Until(Function() app.Agent.Run(AddressOf MdiBounds).Split(";"c).Length = 1))
+
+            Assert.Equal("True", Value(app, "fMain.mnuTrash2.Checked"))
+            ClickOn(app, "fMain.mnuTrash2")
+            Assert.True(Until(Function() Value(app, "fMain.mnuTrash.Visible") = "False"))
+        End Using
+        Assert.Equal("32|0|0", ReadCfg(site, "_cfggeneral"))
+    End Sub
+
 End Class
