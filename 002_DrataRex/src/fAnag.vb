@@ -1779,7 +1779,8 @@ Public Class fAnag
             If File.Exists(s) Then File.Delete(s)
             f.Save(s)
             f.Close()
-            Process.Start(s)
+            ' Mono opens no document by itself: xdg-open (xdg-utils) opens it in the desktop's viewer.
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then Process.Start(s) Else Process.Start("xdg-open", """" & s & """")
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace,
                             myCfg.SoftwareName, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -12,9 +12,19 @@ Module mPrint
     Public Const cVB = 113.2                    'Distanza compensatoria mm Body PrintDocument verticale
     Public Const cHB = 56.6                     'Distanza compensatoria mm Body PrintDocument orizzntale
 
+    ' Set before the fonts below: off Windows PDFsharp finds no font file through GDI.
+    Private ReadOnly FontResolverSet As Boolean = SetFontResolver()
+
     Public fHdr As New XFont("AxFt01", 14, XFontStyle.Bold)
     Public fFtr As New XFont("AxFt01", 7, XFontStyle.Regular)
     Public fBody As New XFont("AxFt01", 9, XFontStyle.Regular)
+
+    Private Function SetFontResolver() As Boolean
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT AndAlso PdfSharp.Fonts.GlobalFontSettings.FontResolver Is Nothing Then
+            PdfSharp.Fonts.GlobalFontSettings.FontResolver = New cFontResolver
+        End If
+        Return True
+    End Function
 
     Public Sub PDF_SetLayout(ByRef cfglayout As mCfg.tCfgLayout, ByVal sDirImg As String)
 
