@@ -305,7 +305,8 @@ Public Class fLic
                 Dim sw As New IO.StreamWriter(path, True, System.Text.Encoding.Default)
                 sw.Write(msg)
                 sw.Close()
-                Process.Start(path)
+                ' Mono opens no document by itself: xdg-open (xdg-utils) opens it in the desktop's editor.
+                If Environment.OSVersion.Platform = PlatformID.Win32NT Then Process.Start(path) Else Process.Start("xdg-open", """" & path & """")
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, myCfg.SoftwareName)
             End Try
