@@ -107,8 +107,7 @@ Public Class fAbout
     End Sub
 
     Private Sub lblTaltavio_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblTaltavio.LinkClicked
-        ' Mono opens no address by itself: xdg-open (xdg-utils) opens it in the desktop's browser.
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Process.Start(My.Resources.TALTAVIO_WEBSITE) Else Process.Start("xdg-open", """" & My.Resources.TALTAVIO_WEBSITE & """")
+        ShellOpen(My.Resources.TALTAVIO_WEBSITE)
     End Sub
 
     Private Sub lnkLic_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkLic.LinkClicked

@@ -125,7 +125,7 @@ Public Class fCfgCloud
         WB.Tag = ""
         btnReg.Enabled = True
         If System.Text.RegularExpressions.Regex.IsMatch(page, "<title>\s*taltavio cloud register\s*</title>", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
-            Process.Start("xdg-open", """" & URL & """")
+            ShellOpen(URL)
         Else
             MsgBox("UNKNOWN ERROR", MsgBoxStyle.Information, mEnvironment.myCfg.SoftwareName)
         End If

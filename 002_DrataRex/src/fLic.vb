@@ -305,7 +305,7 @@ Public Class fLic
                 Dim sw As New IO.StreamWriter(path, True, System.Text.Encoding.Default)
                 sw.Write(msg)
                 sw.Close()
-                Process.Start(path)
+                ShellOpen(path)
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Information, myCfg.SoftwareName)
             End Try
@@ -318,8 +318,7 @@ Public Class fLic
     End Sub
 
     Private Sub lblTaltavio_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lblTaltavio.LinkClicked
-        ' Mono opens no address by itself: xdg-open (xdg-utils) opens it in the desktop's browser.
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Process.Start(My.Resources.TALTAVIO_WEBSITE) Else Process.Start("xdg-open", """" & My.Resources.TALTAVIO_WEBSITE & """")
+        ShellOpen(My.Resources.TALTAVIO_WEBSITE)
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles picM.Click

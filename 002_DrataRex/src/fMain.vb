@@ -348,8 +348,7 @@ Public Class fMain
         f.WindowState = FormWindowState.Normal
     End Sub
     Private Sub OpenAxelweb(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuWeb.Click
-        ' Mono opens no address by itself: xdg-open (xdg-utils) opens it in the desktop's browser.
-        If Environment.OSVersion.Platform = PlatformID.Win32NT Then System.Diagnostics.Process.Start(My.Resources.TALTAVIO_WEBSITE) Else System.Diagnostics.Process.Start("xdg-open", """" & My.Resources.TALTAVIO_WEBSITE & """")
+        ShellOpen(My.Resources.TALTAVIO_WEBSITE)
     End Sub
     Private Sub OpenCfgMailing(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCfgMailing.Click
         Dim f As New fCfgMailing
@@ -558,7 +557,7 @@ Public Class fMain
         ' exist gives message 2044.
         If s.Length = 0 Then Exit Sub
         If IO.File.Exists(s) = True Then
-            System.Diagnostics.Process.Start(s)
+            ShellOpen(s)
         Else
             MsgBox(GetTXT(2044, cnMain), MsgBoxStyle.Information, myCfg.SoftwareName)
         End If

@@ -824,11 +824,18 @@ Module mMain
                     Dim sKey As String = MsgBox(GetTXT(816, cnMain), MsgBoxStyle.OkOnly, myCfg.SoftwareName).ToString.ToLower
                 End If
             Case Else 'Esegue un programma esterno
-                ' Other extensions open with the program Windows associates with them (under Mono,
-                ' which opens no document by itself, through xdg-open).
-                If Environment.OSVersion.Platform = PlatformID.Win32NT Then System.Diagnostics.Process.Start(sPath) Else System.Diagnostics.Process.Start("xdg-open", """" & sPath & """")
+                ' Other extensions open with the program Windows associates with them.
+                ShellOpen(sPath)
         End Select
         Cursor.Current = Cursors.Default
+    End Sub
+
+    ''' <summary>
+    ''' Opens a document or an address with the desktop's program for it: through the Windows shell,
+    ''' or elsewhere through xdg-open (xdg-utils), since Mono's shell opens neither.
+    ''' </summary>
+    Public Sub ShellOpen(s As String)
+        If Environment.OSVersion.Platform = PlatformID.Win32NT Then Process.Start(s) Else Process.Start("xdg-open", """" & s & """")
     End Sub
 
     Public Function OpenPnl(id As Long, fParent As Form) As fPnl
