@@ -322,8 +322,9 @@ Partial Public Class fPrg
     End Sub
 
     Private Sub ViewPanelFD(sender As Object, e As EventArgs) _
-        Handles mnuViewFD.Click
+        Handles mnuViewFD.Click, btnCloseFD.Click
 
+        If sender Is btnCloseFD Then mnuViewFD.Checked = False
         ' Radio devices are loaded only when the panel is being shown.
         spRadio.Panel2Collapsed = Not mnuViewFD.Checked
         If mnuViewFD.Checked Then ShowRadioDevices()

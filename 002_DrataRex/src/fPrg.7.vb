@@ -245,7 +245,7 @@ Partial Public Class fPrg
 
     Private Sub SendCommand(sender As Object, e As EventArgs) Handles btnUpload.Click, mnuSend.Click, mnuSendNoCode.Click,
         btnDownload.Click, mnuRec.Click, mnuMem.Click, btnMem.Click,
-        mnuMemStop.Click, btnMemStop.Click, mnuSendStop.Click, btnUploadStop.Click, mnuRecStop.Click, btnDownloadStop.Click
+        mnuMemStop.Click, btnMemStop.Click, mnuSendStop.Click, btnUploadStop.Click, mnuRecStop.Click, btnDownloadStop.Click, mnuStopUpdateFW.Click
         ' The same running check as aCMD_Click applies to every toolbar and menu sender.
         If Not myComm.IsRunning Then Exit Sub
         Dim vBuff As New List(Of Byte)
@@ -275,6 +275,8 @@ Partial Public Class fPrg
                 myComm.SetCommand(10, Nothing, sender.text)
             Case btnDownloadStop.Name, mnuRecStop.Name
                 myComm.SetCommand(36, Nothing, sender.text)
+            Case mnuStopUpdateFW.Name
+                myComm.SetCommand(132, Nothing, sender.text)
             Case Else
                 Exit Sub
         End Select

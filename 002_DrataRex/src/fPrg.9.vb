@@ -599,7 +599,8 @@ Partial Public Class fPrg
     ''' Copies the structd fields (copia&lt;&gt;0) of idp from 0-based slot a to slot b, with the
     ''' slot arithmetic of cmnuPaste_Click.
     ''' </summary>
-    Private Sub CopySlot(idp As Long, a As Integer, b As Integer, buf As List(Of Byte), cn As OleDbConnection)
+    Private Sub CopySlot(idp As Long, a As Integer, b As Integer, buf As List(Of Byte), cn As OleDbConnection, Optional src As List(Of Byte) = Nothing)
+        If src Is Nothing Then src = buf
         Dim cmd As New OleDbCommand("SELECT * FROM structd WHERE copia<>0 AND idp=?", cn)
         cmd.Parameters.AddWithValue("@idp", idp)
         Dim rd As OleDbDataReader = cmd.ExecuteReader
@@ -619,10 +620,10 @@ Partial Public Class fPrg
                 For n As Integer = 0 To rd("nb") - 1
                     If rd("mb") = -1 Then
                         Dim bit As Integer = 0
-                        If buf(sA + n) And 2 ^ (a Mod 8) Then bit = 1
+                        If src(sA + n) And 2 ^ (a Mod 8) Then bit = 1
                         buf(sB + n) = (buf(sB + n) And Not (2 ^ (b Mod 8))) Or (bit * 2 ^ (b Mod 8))
                     Else
-                        buf(sB + n) = (buf(sB + n) And Not rd("mb")) Or (buf(sA + n) And rd("mb"))
+                        buf(sB + n) = (buf(sB + n) And Not rd("mb")) Or (src(sA + n) And rd("mb"))
                     End If
                 Next
             Next
@@ -764,6 +765,64 @@ Partial Public Class fPrg
                                      ResetStato()
                                      CmdMenuHandler()
                                  End Sub))
+    End Sub
+#End Region
+
+#Region "View and entries"
+    ''' <summary>
+    ''' Resets the selected trw2 entry to its factory default: its copia fields come from the same
+    ''' slot of DirSys\<model>.prg, the file fPrg_Load pads a short program from.
+    ''' </summary>
+    Private Sub cmnuTrw2Reset_Click(sender As Object, e As EventArgs) Handles cmnuTrw2Reset.Click
+        If IsNothing(trw2.SelectedNode) Then Exit Sub
+        Dim sFilePrg As String = IO.Path.Combine(myCfg.DirSys, myComm.Prg(0).ToString & ".prg")
+        If Not IO.File.Exists(sFilePrg) Then Exit Sub
+        Dim n2 As TreeNode = trw2.SelectedNode
+        Dim ix As Integer = Val(GetParameter(n2.Tag, "ix:")) - 1
+        CopySlot(Val(GetParameter(n2.Tag, "id:")), ix, ix, myComm.Prg, myCN, New List(Of Byte)(IO.File.ReadAllBytes(sFilePrg)))
+        SomethingToSave = True
+        LoadData(Val(GetParameter(n2.Tag, "id:")), ix + 1, myCN, grd, myComm.Prg)
+        RefreshNode2(n2, myCN, myComm.Prg)
+    End Sub
+
+    ''' <summary>Shows (1) or hides (0) the advanced parameters: trw1 is built again with the new level.</summary>
+    Private Sub AdvView(sender As Object, e As EventArgs) Handles btnAdvPlus.Click, btnAdvMinus.Click, mnuAdvPlus.Click, mnuAdvMinus.Click
+        myCfgPrg.prg_adv = If(sender Is btnAdvPlus Or sender Is mnuAdvPlus, 1, 0)
+        mnuAdvPlus.Visible = (myCfgPrg.prg_adv = 0)
+        mnuAdvMinus.Visible = (myCfgPrg.prg_adv = 1)
+        btnAdvPlus.Visible = (myCfgPrg.prg_adv = 0) And (myCpy <> "OBRINIX")
+        btnAdvMinus.Visible = (myCfgPrg.prg_adv = 1) And (myCpy <> "OBRINIX")
+        trw1.Nodes.Clear()
+        LoadNodes(Nothing, trw1, myCN, myComm.Prg)
+        trw1.SelectedNode = trw1.Nodes(0).FirstNode
+    End Sub
+
+    ''' <summary>The setting read at the next opening (_cfgprg.prg_adv).</summary>
+    Private Sub mnuAdvOpen_Click(sender As Object, e As EventArgs) Handles mnuAdvOpen.Click
+        Dim c As New tCfgPrg
+        Get_CfgPrg(myCfg.DirSys, c, myCpy)
+        c.prg_adv = Math.Abs(Val(mnuAdvOpen.Checked))
+        Set_CfgPrg(myCfg.DirSys, c)
+    End Sub
+
+    ''' <summary>Only the programmed items (cdir_all 0) or all of them (1) in the field-devices pane.</summary>
+    Private Sub mnuViewOnlyProgrammedItems_Click(sender As Object, e As EventArgs) Handles mnuViewOnlyProgrammedItems.Click
+        myCfgPrg.cdir_all = If(mnuViewOnlyProgrammedItems.Checked, 0, 1)
+        Set_CfgPrg(myCfg.DirSys, myCfgPrg)
+        If mnuViewFD.Checked Then ShowRadioDevices()
+    End Sub
+
+    Private Sub chk_Click(sender As Object, e As EventArgs) Handles chk.Click, unchk.Click
+        For Each it As ListViewItem In lsw.Items
+            it.Checked = sender Is chk
+        Next
+    End Sub
+
+    Private Sub mnuUpdateFW_Click(sender As Object, e As EventArgs) Handles mnuUpdateFW.Click
+        Dim f As New fFW2
+        f.myCaller = myComm
+        f.ShowDialog()
+        CmdMenuHandler()
     End Sub
 #End Region
 

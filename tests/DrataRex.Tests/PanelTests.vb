@@ -81,6 +81,30 @@ Friend Module PrgSteps
         t.SelectedNode = t.Nodes(0).Nodes(3)
         Return t.SelectedNode.Text
     End Function
+    Function GridRows() As String
+        Return Find(Of DataGridView)("grd").Rows.Count.ToString
+    End Function
+
+    Function SelectZone1() As String
+        Dim t As TreeView = Find(Of TreeView)("trw2")
+        t.SelectedNode = t.Nodes(0)
+        Return t.SelectedNode.Text
+    End Function
+
+    ''' <summary>The events fMem lists, one line each: date, time and text.</summary>
+    Function MemList() As String
+        Dim f As fMem = Application.OpenForms.OfType(Of fMem).First()
+        Return String.Join(vbLf, f.lsw.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(5).Text))
+    End Function
+
+    ''' <summary>Picks the firmware file DRX_FILE and the first device in fFW2, then presses OK.</summary>
+    Function SendFirmware() As String
+        Dim f As fFW2 = Application.OpenForms.OfType(Of fFW2).First()
+        f.txtFile.Text = Environment.GetEnvironmentVariable("DRX_FILE")
+        f.cmb.SelectedIndex = 0
+        f.BeginInvoke(Sub() f.btnOK.PerformClick())
+        Return ""
+    End Function
 End Module
 
 ''' <summary>
@@ -97,7 +121,7 @@ Friend Class PrgRun
     Public ReadOnly PrgFile As String
 
     Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
-        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1;")
+        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);")
         Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
@@ -241,6 +265,73 @@ Public Class PanelTests
             Assert.Equal("123456", r.App.Agent.Run(AddressOf FirstCell))
             r.Click("cmnuTrw1Rec")
             Assert.Equal("123478", r.WaitFor(AddressOf FirstCell, Function(s) s = "123478"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResetsAnEntryShowsAdvancedParametersAndSaves()
+        Using r As New PrgRun()
+            ' Zone 1's type (copia) goes back to the default 2 of sys/24.prg; its name is no copia field.
+            r.Panel.Prg(256) = 3
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnDownload")
+            r.WaitLog("Trasferimento programmazione completato")
+            Assert.Equal("1 Porta", r.App.Agent.Run(AddressOf SelectZone1))
+            r.Click("cmnuTrw2Reset")
+            Assert.Equal("7", r.App.Agent.Run(AddressOf GridRows))
+            r.Click("btnAdvPlus")
+            Assert.Equal("8", r.WaitFor(AddressOf GridRows, Function(s) s = "8"))
+            r.Click("mnuAdvMinus")
+            Assert.Equal("7", r.WaitFor(AddressOf GridRows, Function(s) s = "7"))
+            r.Click("btnSave")
+            PrgRun.Until(Function() Text.Encoding.ASCII.GetString(File.ReadAllBytes(r.PrgFile), 64, 5) = "Porta")
+            Assert.Equal(2, File.ReadAllBytes(r.PrgFile)(256))
+            Assert.Equal("Porta", Text.Encoding.ASCII.GetString(File.ReadAllBytes(r.PrgFile), 64, 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadsTheEventMemoryIntoAMemFileThatFMemLists()
+        Using r As New PrgRun()
+            r.Panel.Memory.Add(SimulatedPanel.DirRecord(New DateTime(2026, 3, 4, 5, 6, 7), 1, 1))
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnMem")
+            r.WaitLog("Download memoria eventi completato")
+            Assert.True(r.App.Agent.WaitForm("fMem"), "fMem")
+            Dim mem As String = Directory.GetFiles(Path.GetDirectoryName(r.PrgFile), "*.mem").Single()
+            Dim b As Byte() = File.ReadAllBytes(mem)
+            Assert.Equal(24, b(0))
+            Assert.Equal(SimulatedPanel.DirRecord(New DateTime(2026, 3, 4, 5, 6, 7), 1, 1), b.Skip(6).Take(8).ToArray())
+            Assert.Contains("05:06:07", r.App.Agent.Run(AddressOf MemList))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendsTheFirmwareAndStopsIt()
+        Using r As New PrgRun()
+            Dim bin As String = Path.Combine(r.Site.Base, "fw.bin")
+            Dim fw As Byte() = Enumerable.Range(0, 3000).Select(Function(i) CByte(i Mod 251)).ToArray()
+            File.WriteAllBytes(bin, fw)
+            Environment.SetEnvironmentVariable("DRX_FILE", bin)
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            ' Stopped while the panel is slow to answer, then sent whole.
+            r.Panel.ReplyDelayMs = 300
+            r.Click("mnuUpdateFW")
+            Assert.True(r.App.Agent.WaitForm("fFW2"), "fFW2")
+            r.App.Agent.Run(AddressOf SendFirmware)
+            r.Click("mnuStopUpdateFW")
+            ' cComm2 ends a stopped transfer as a finished one (log 79).
+            r.WaitLog("Invio FW completato")
+            Assert.True(r.Panel.FwImage.Count < fw.Length)
+            r.Panel.ReplyDelayMs = 0
+            r.Click("mnuUpdateFW")
+            Assert.True(r.App.Agent.WaitForm("fFW2"), "fFW2")
+            r.App.Agent.Run(AddressOf SendFirmware)
+            r.WaitLog("Invio FW completato", 2)
+            Assert.Equal(fw, r.Panel.FwImage.ToArray())
         End Using
     End Sub
 
