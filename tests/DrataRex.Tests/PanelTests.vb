@@ -105,6 +105,14 @@ Friend Module PrgSteps
         f.BeginInvoke(Sub() f.btnOK.PerformClick())
         Return ""
     End Function
+    ''' <summary>Sends fPrgCmd's first test (zone alarm) on zone 3.</summary>
+    Function SendTestCommand() As String
+        Dim f As fPrgCmd = Application.OpenForms.OfType(Of fPrgCmd).First()
+        f.cmb.SelectedIndex = 0
+        f.nud.Value = 3
+        f.btnSend.PerformClick()
+        Return f.lblRes.Text
+    End Function
 End Module
 
 ''' <summary>
@@ -332,6 +340,20 @@ Public Class PanelTests
             r.App.Agent.Run(AddressOf SendFirmware)
             r.WaitLog("Invio FW completato", 2)
             Assert.Equal(fw, r.Panel.FwImage.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendsATestCommandFromFPrgCmd()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnTest")
+            Assert.True(r.App.Agent.WaitForm("fPrgCmd"), "fPrgCmd")
+            Assert.Equal("ZO_Test_Alarm", r.App.Agent.Run(AddressOf SendTestCommand))
+            ' 'b' and the zone bitmap: zone 3 is bit 2.
+            PrgRun.Until(Function() r.Panel.Received.ToArray().Any(Function(d) d.Length = 2 AndAlso d(0) = 98 AndAlso d(1) = 4))
+            Assert.Contains(r.Panel.Received.ToArray(), Function(d) d.Length = 2 AndAlso d(0) = 98 AndAlso d(1) = 4)
         End Using
     End Sub
 
