@@ -252,7 +252,9 @@ Partial Public Class fPrg
             TRW2_SetMenu1()
 
         End If
-        grd.CurrentCell = grd.Rows(row).Cells(column)
+        ' The rebuilt grid may be shorter (another node, or none with data): the link monitor calls
+        ' this and must not end on it.
+        If row < grd.Rows.Count AndAlso column < grd.Columns.Count Then grd.CurrentCell = grd.Rows(row).Cells(column)
 
     End Sub
 

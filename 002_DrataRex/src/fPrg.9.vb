@@ -805,11 +805,13 @@ Partial Public Class fPrg
         Set_CfgPrg(myCfg.DirSys, c)
     End Sub
 
-    ''' <summary>Only the programmed items (cdir_all 0) or all of them (1) in the field-devices pane.</summary>
+    ''' <summary>Only the programmed items (cdir_all 0) or all of them (1) in the object lists and the field-devices pane.</summary>
     Private Sub mnuViewOnlyProgrammedItems_Click(sender As Object, e As EventArgs) Handles mnuViewOnlyProgrammedItems.Click
         myCfgPrg.cdir_all = If(mnuViewOnlyProgrammedItems.Checked, 0, 1)
         Set_CfgPrg(myCfg.DirSys, myCfgPrg)
-        If mnuViewFD.Checked Then ShowRadioDevices()
+        LoadCdirPanels()
+        ShowRadioDevices()
+        RefreshStato()
     End Sub
 
     Private Sub chk_Click(sender As Object, e As EventArgs) Handles chk.Click, unchk.Click

@@ -113,6 +113,40 @@ Friend Module PrgSteps
         f.btnSend.PerformClick()
         Return f.lblRes.Text
     End Function
+    ''' <summary>A private member of fPrg, by name.</summary>
+    Function Member(Of T)(name As String) As T
+        Dim f As fPrg = Prg()
+        Const flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim p As Reflection.PropertyInfo = f.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(f), T)
+        Return CType(f.GetType().GetField(name, flags).GetValue(f), T)
+    End Function
+
+    ''' <summary>Shows the zones in the first object list of the live panel (btnObj1's family item).</summary>
+    Function ShowZones() As String
+        Member(Of ToolStripDropDownButton)("btnObj1").DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Name.EndsWith("|ZO")).PerformClick()
+        Return Find(Of ListView)("lsw1").Items.Count.ToString
+    End Function
+
+    Function Zone2State() As String
+        Return Find(Of ListView)("lsw1").Items("ZO2").SubItems(1).Text
+    End Function
+
+    ''' <summary>Selects zone 2 alone and gives it the object command named in DRX_ITEM, once that is enabled.</summary>
+    Function ZoneCommand() As String
+        For Each it As ListViewItem In Find(Of ListView)("lsw1").Items
+            it.Selected = it.Name = "ZO2"
+        Next
+        Dim c As ToolStripMenuItem = Member(Of ToolStripMenuItem())("aCMD").First(Function(i) i IsNot Nothing AndAlso i.Text = Environment.GetEnvironmentVariable("DRX_ITEM"))
+        If Not c.Enabled Then Return "disabled"
+        c.PerformClick()
+        Return "clicked"
+    End Function
+
+    Function ZoneNames() As String
+        Return String.Join(",", Find(Of ListView)("lsw1").Items.Cast(Of ListViewItem).Where(Function(i) i.Name.StartsWith("ZO")).Select(Function(i) i.Name))
+    End Function
+
 End Module
 
 ''' <summary>
@@ -129,7 +163,9 @@ Friend Class PrgRun
     Public ReadOnly PrgFile As String
 
     Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
-        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);")
+        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);" &
+            " INSERT INTO obj_map (id, obj, obj_ord) VALUES (1, 'ZO', 1); INSERT INTO pnl_map (pnl, obj, map, sb, mb, nb, offset, offset2) VALUES (24, 'ZO', 1, 4, -1, 1, 0, 1);" &
+            " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');")
         Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
@@ -354,6 +390,26 @@ Public Class PanelTests
             ' 'b' and the zone bitmap: zone 3 is bit 2.
             PrgRun.Until(Function() r.Panel.Received.ToArray().Any(Function(d) d.Length = 2 AndAlso d(0) = 98 AndAlso d(1) = 4))
             Assert.Contains(r.Panel.Received.ToArray(), Function(d) d.Length = 2 AndAlso d(0) = 98 AndAlso d(1) = 4)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheLiveZoneStatusBypassesAZoneAndShowsAllZones()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("mnuViewCdir")
+            r.App.Agent.Run(AddressOf ShowZones)
+            ' Only the programmed zones (the even ones of sys/24.prg) until all are asked for.
+            Assert.Equal("ZO2,ZO4,ZO6,ZO8", r.App.Agent.Run(AddressOf ZoneNames))
+            Assert.Equal("Inclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
+            ' Zone 2 bypassed from the list's command: the panel's status frame shows it.
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Escludi")
+            Assert.Equal("clicked", r.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
+            Assert.Equal("Esclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Esclusa"))
+            Assert.Equal(2, r.Panel.Status(4))
+            r.Click("mnuViewOnlyProgrammedItems")
+            Assert.Equal("ZO1,ZO2,ZO3,ZO4,ZO5,ZO6,ZO7,ZO8", r.WaitFor(AddressOf ZoneNames, Function(s) s.StartsWith("ZO1")))
         End Using
     End Sub
 
