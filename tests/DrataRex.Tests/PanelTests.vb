@@ -413,4 +413,24 @@ Public Class PanelTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RefusesAWrongCode()
+        Using r As New PrgRun(code:="654321654321")
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice non riconosciuto")
+            Assert.False(r.Panel.LoggedIn)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EndsTheLinkWhenThePanelStopsAnswering()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Panel.ReplyDelayMs = 30000
+            r.WaitLog("Timeout")
+            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+        End Using
+    End Sub
+
 End Class
