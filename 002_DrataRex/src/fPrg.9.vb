@@ -826,6 +826,25 @@ Partial Public Class fPrg
         f.ShowDialog()
         CmdMenuHandler()
     End Sub
+
+    ''' <summary>
+    ''' Registers this panel with the cloud service: the request fCfgCloud makes for the PC, with the
+    ''' panel's address (Prg_Ip:Prg_Tcp,Prg_Tcp2) in a5 where the PC sends 0.0.0.0:0,0. The answer,
+    ''' or the error, is shown.
+    ''' </summary>
+    Private Sub mnuCloudReg_Click(sender As Object, e As EventArgs) Handles mnuCloudReg.Click
+        Get_CfgCloud(myCfg.DirSys, myCfgCloud)
+        Dim cfgs As String = myComm.Prg_Ip & ":" & myComm.Prg_Tcp.ToString & "," & myComm.Prg_Tcp2.ToString
+        cfgs = Convert.ToBase64String(System.Text.Encoding.ASCII.GetBytes(cfgs))
+        Dim URL As String = String.Concat(myCfgCloud.RegisterServiceURL, "?a1=" & myCfgCloud.devicemac, "&a2=" & mMessenger.cManufactorCode, "&a3=0", "&a4=0", "&a5=" + cfgs)
+        Try
+            Using wc As New System.Net.WebClient
+                MsgBox(wc.DownloadString(URL), MsgBoxStyle.Information, myCfg.SoftwareName)
+            End Using
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, myCfg.SoftwareName)
+        End Try
+    End Sub
 #End Region
 
 End Class

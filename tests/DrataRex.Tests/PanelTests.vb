@@ -433,4 +433,22 @@ Public Class PanelTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RegistersThePanelWithTheCloud()
+        Dim cloud As New CloudService()
+        cloud.Start()
+        Try
+            Using r As New PrgRun()
+                File.WriteAllText(Path.Combine(r.Site.Base, "sys", "cfg", "_cfgcloud"), DravoTec.Functions.DB_Crypto("|||PC|0A0B0C0D0E0F|0|" & cloud.Url & "|"))
+                r.Click("mnuCloudReg")
+                r.Answer("OK")
+            End Using
+            ' The program's address of the panel, 127.0.0.1:5000 (sys/24.prg), and its second port.
+            Assert.StartsWith("a1=0A0B0C0D0E0F&a2=AX&a3=0&a4=0&a5=", cloud.Registrations.Single())
+            Assert.StartsWith("127.0.0.1:5000,", Text.Encoding.ASCII.GetString(Convert.FromBase64String(Uri.UnescapeDataString(cloud.Registrations.Single().Split({"a5="}, StringSplitOptions.None)(1)))))
+        Finally
+            cloud.Stop()
+        End Try
+    End Sub
+
 End Class
