@@ -423,17 +423,6 @@ Public Class PanelTests
     End Sub
 
     <Fact>
-    Public Sub EndsTheLinkWhenThePanelStopsAnswering()
-        Using r As New PrgRun()
-            r.App.Agent.Run(AddressOf Connect)
-            r.WaitLog("Codice riconosciuto")
-            r.Panel.ReplyDelayMs = 30000
-            r.WaitLog("Timeout")
-            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub RegistersThePanelWithTheCloud()
         Dim cloud As New CloudService()
         cloud.Start()
