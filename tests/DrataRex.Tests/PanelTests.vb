@@ -81,6 +81,72 @@ Friend Module PrgSteps
         t.SelectedNode = t.Nodes(0).Nodes(3)
         Return t.SelectedNode.Text
     End Function
+    Function GridRows() As String
+        Return Find(Of DataGridView)("grd").Rows.Count.ToString
+    End Function
+
+    Function SelectZone1() As String
+        Dim t As TreeView = Find(Of TreeView)("trw2")
+        t.SelectedNode = t.Nodes(0)
+        Return t.SelectedNode.Text
+    End Function
+
+    ''' <summary>The events fMem lists, one line each: date, time and text.</summary>
+    Function MemList() As String
+        Dim f As fMem = Application.OpenForms.OfType(Of fMem).First()
+        Return String.Join(vbLf, f.lsw.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(2).Text & " " & i.SubItems(5).Text))
+    End Function
+
+    ''' <summary>Picks the firmware file DRX_FILE and the first device in fFW2, then presses OK.</summary>
+    Function SendFirmware() As String
+        Dim f As fFW2 = Application.OpenForms.OfType(Of fFW2).First()
+        f.txtFile.Text = Environment.GetEnvironmentVariable("DRX_FILE")
+        f.cmb.SelectedIndex = 0
+        f.BeginInvoke(Sub() f.btnOK.PerformClick())
+        Return ""
+    End Function
+    ''' <summary>Sends fPrgCmd's first test (zone alarm) on zone 3.</summary>
+    Function SendTestCommand() As String
+        Dim f As fPrgCmd = Application.OpenForms.OfType(Of fPrgCmd).First()
+        f.cmb.SelectedIndex = 0
+        f.nud.Value = 3
+        f.btnSend.PerformClick()
+        Return f.lblRes.Text
+    End Function
+    ''' <summary>A private member of fPrg, by name.</summary>
+    Function Member(Of T)(name As String) As T
+        Dim f As fPrg = Prg()
+        Const flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim p As Reflection.PropertyInfo = f.GetType().GetProperty(name, flags)
+        If p IsNot Nothing Then Return CType(p.GetValue(f), T)
+        Return CType(f.GetType().GetField(name, flags).GetValue(f), T)
+    End Function
+
+    ''' <summary>Shows the zones in the first object list of the live panel (btnObj1's family item).</summary>
+    Function ShowZones() As String
+        Member(Of ToolStripDropDownButton)("btnObj1").DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Name.EndsWith("|ZO")).PerformClick()
+        Return Find(Of ListView)("lsw1").Items.Count.ToString
+    End Function
+
+    Function Zone2State() As String
+        Return Find(Of ListView)("lsw1").Items("ZO2").SubItems(1).Text
+    End Function
+
+    ''' <summary>Selects zone 2 alone and gives it the object command named in DRX_ITEM, once that is enabled.</summary>
+    Function ZoneCommand() As String
+        For Each it As ListViewItem In Find(Of ListView)("lsw1").Items
+            it.Selected = it.Name = "ZO2"
+        Next
+        Dim c As ToolStripMenuItem = Member(Of ToolStripMenuItem())("aCMD").First(Function(i) i IsNot Nothing AndAlso i.Text = Environment.GetEnvironmentVariable("DRX_ITEM"))
+        If Not c.Enabled Then Return "disabled"
+        c.PerformClick()
+        Return "clicked"
+    End Function
+
+    Function ZoneNames() As String
+        Return String.Join(",", Find(Of ListView)("lsw1").Items.Cast(Of ListViewItem).Where(Function(i) i.Name.StartsWith("ZO")).Select(Function(i) i.Name))
+    End Function
+
 End Module
 
 ''' <summary>
@@ -97,7 +163,9 @@ Friend Class PrgRun
     Public ReadOnly PrgFile As String
 
     Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
-        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1;")
+        Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);" &
+            " INSERT INTO obj_map (id, obj, obj_ord) VALUES (1, 'ZO', 1); INSERT INTO pnl_map (pnl, obj, map, sb, mb, nb, offset, offset2) VALUES (24, 'ZO', 1, 4, -1, 1, 0, 1);" &
+            " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');")
         Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
@@ -242,6 +310,134 @@ Public Class PanelTests
             r.Click("cmnuTrw1Rec")
             Assert.Equal("123478", r.WaitFor(AddressOf FirstCell, Function(s) s = "123478"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResetsAnEntryShowsAdvancedParametersAndSaves()
+        Using r As New PrgRun()
+            ' Zone 1's type (copia) goes back to the default 2 of sys/24.prg; its name is no copia field.
+            r.Panel.Prg(256) = 3
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnDownload")
+            r.WaitLog("Trasferimento programmazione completato")
+            Assert.Equal("1 Porta", r.App.Agent.Run(AddressOf SelectZone1))
+            r.Click("cmnuTrw2Reset")
+            Assert.Equal("7", r.App.Agent.Run(AddressOf GridRows))
+            r.Click("btnAdvPlus")
+            Assert.Equal("8", r.WaitFor(AddressOf GridRows, Function(s) s = "8"))
+            r.Click("mnuAdvMinus")
+            Assert.Equal("7", r.WaitFor(AddressOf GridRows, Function(s) s = "7"))
+            r.Click("btnSave")
+            PrgRun.Until(Function() Text.Encoding.ASCII.GetString(File.ReadAllBytes(r.PrgFile), 64, 5) = "Porta")
+            Assert.Equal(2, File.ReadAllBytes(r.PrgFile)(256))
+            Assert.Equal("Porta", Text.Encoding.ASCII.GetString(File.ReadAllBytes(r.PrgFile), 64, 5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReadsTheEventMemoryIntoAMemFileThatFMemLists()
+        Using r As New PrgRun()
+            r.Panel.Memory.Add(SimulatedPanel.DirRecord(New DateTime(2026, 3, 4, 5, 6, 7), 1, 1))
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnMem")
+            r.WaitLog("Download memoria eventi completato")
+            Assert.True(r.App.Agent.WaitForm("fMem"), "fMem")
+            Dim mem As String = Directory.GetFiles(Path.GetDirectoryName(r.PrgFile), "*.mem").Single()
+            Dim b As Byte() = File.ReadAllBytes(mem)
+            Assert.Equal(24, b(0))
+            Assert.Equal(SimulatedPanel.DirRecord(New DateTime(2026, 3, 4, 5, 6, 7), 1, 1), b.Skip(6).Take(8).ToArray())
+            Assert.Contains("05:06:07", r.App.Agent.Run(AddressOf MemList))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendsTheFirmwareAndStopsIt()
+        Using r As New PrgRun()
+            Dim bin As String = Path.Combine(r.Site.Base, "fw.bin")
+            Dim fw As Byte() = Enumerable.Range(0, 3000).Select(Function(i) CByte(i Mod 251)).ToArray()
+            File.WriteAllBytes(bin, fw)
+            Environment.SetEnvironmentVariable("DRX_FILE", bin)
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            ' Stopped while the panel is slow to answer, then sent whole.
+            r.Panel.ReplyDelayMs = 300
+            r.Click("mnuUpdateFW")
+            Assert.True(r.App.Agent.WaitForm("fFW2"), "fFW2")
+            r.App.Agent.Run(AddressOf SendFirmware)
+            r.Click("mnuStopUpdateFW")
+            ' cComm2 ends a stopped transfer as a finished one (log 79).
+            r.WaitLog("Invio FW completato")
+            Assert.True(r.Panel.FwImage.Count < fw.Length)
+            r.Panel.ReplyDelayMs = 0
+            r.Click("mnuUpdateFW")
+            Assert.True(r.App.Agent.WaitForm("fFW2"), "fFW2")
+            r.App.Agent.Run(AddressOf SendFirmware)
+            r.WaitLog("Invio FW completato", 2)
+            Assert.Equal(fw, r.Panel.FwImage.ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SendsATestCommandFromFPrgCmd()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("btnTest")
+            Assert.True(r.App.Agent.WaitForm("fPrgCmd"), "fPrgCmd")
+            Assert.Equal("ZO_Test_Alarm", r.App.Agent.Run(AddressOf SendTestCommand))
+            ' 'b' and the zone bitmap: zone 3 is bit 2.
+            PrgRun.Until(Function() r.Panel.Received.ToArray().Any(Function(d) d.Length = 2 AndAlso d(0) = 98 AndAlso d(1) = 4))
+            Assert.Contains(r.Panel.Received.ToArray(), Function(d) d.Length = 2 AndAlso d(0) = 98 AndAlso d(1) = 4)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheLiveZoneStatusBypassesAZoneAndShowsAllZones()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("mnuViewCdir")
+            r.App.Agent.Run(AddressOf ShowZones)
+            ' Only the programmed zones (the even ones of sys/24.prg) until all are asked for.
+            Assert.Equal("ZO2,ZO4,ZO6,ZO8", r.App.Agent.Run(AddressOf ZoneNames))
+            Assert.Equal("Inclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
+            ' Zone 2 bypassed from the list's command: the panel's status frame shows it.
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Escludi")
+            Assert.Equal("clicked", r.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
+            Assert.Equal("Esclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Esclusa"))
+            Assert.Equal(2, r.Panel.Status(4))
+            r.Click("mnuViewOnlyProgrammedItems")
+            Assert.Equal("ZO1,ZO2,ZO3,ZO4,ZO5,ZO6,ZO7,ZO8", r.WaitFor(AddressOf ZoneNames, Function(s) s.StartsWith("ZO1")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RefusesAWrongCode()
+        Using r As New PrgRun(code:="654321654321")
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice non riconosciuto")
+            Assert.False(r.Panel.LoggedIn)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RegistersThePanelWithTheCloud()
+        Dim cloud As New CloudService()
+        cloud.Start()
+        Try
+            Using r As New PrgRun()
+                File.WriteAllText(Path.Combine(r.Site.Base, "sys", "cfg", "_cfgcloud"), DravoTec.Functions.DB_Crypto("|||PC|0A0B0C0D0E0F|0|" & cloud.Url & "|"))
+                r.Click("mnuCloudReg")
+                r.Answer("OK")
+            End Using
+            ' The program's address of the panel, 127.0.0.1:5000 (sys/24.prg), and its second port.
+            Assert.StartsWith("a1=0A0B0C0D0E0F&a2=AX&a3=0&a4=0&a5=", cloud.Registrations.Single())
+            Assert.StartsWith("127.0.0.1:5000,", Text.Encoding.ASCII.GetString(Convert.FromBase64String(Uri.UnescapeDataString(cloud.Registrations.Single().Split({"a5="}, StringSplitOptions.None)(1)))))
+        Finally
+            cloud.Stop()
+        End Try
     End Sub
 
 End Class
