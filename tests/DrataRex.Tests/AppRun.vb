@@ -17,6 +17,9 @@ Friend Class AppRun
     Public ReadOnly Agent As Agent
 
     Public Sub New(bin As String)
+        ' The thread pool is the process's: threads that earlier programs left waiting must not
+        ' starve the web requests of the next one.
+        ThreadPool.SetMinThreads(64, 64)
         Dim setup As New AppDomainSetup With {.ApplicationBase = bin}
         domain = AppDomain.CreateDomain("DrataRex", Nothing, setup)
         Dim exe As String = Path.Combine(bin, "DrataRex.exe")

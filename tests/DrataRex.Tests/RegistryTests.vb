@@ -295,6 +295,10 @@ Public Class RegistryTests
             site.Sql("archive/obmain.mdb", "INSERT INTO rubrica (id, name, lvl, del) VALUES (7, '" & app.Agent.Run(AddressOf Crypt) & "', '" & app.Agent.Run(AddressOf CryptZero) & "', 0);")
             Environment.SetEnvironmentVariable("DRX_ARG", "7")
             Answer(app, AddressOf DeleteDocument, "OK")
+            For i As Integer = 1 To 100
+                If Not File.Exists(doc) Then Exit For
+                Threading.Thread.Sleep(200)
+            Next
             Assert.False(File.Exists(doc))
             Assert.Empty(Directory.GetFiles(Path.Combine(site.Base, "archive", "usr"), "*", SearchOption.AllDirectories))
         End Using
