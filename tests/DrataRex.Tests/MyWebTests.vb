@@ -240,11 +240,12 @@ Public Class MyWebTests
         Return ""
     End Function
 
-    Private Shared Function Edit(r As MwRun, item As String, node As String) As String
+    ' Gives the first element once the dialog is gone and the reloaded list starts with expected.
+    Private Shared Function Edit(r As MwRun, item As String, node As String, Optional expected As String = "") As String
         Open(r, item, "fMyWebEdit")
         Environment.SetEnvironmentVariable("DRX_NODE", node)
         r.App.Agent.Run(AddressOf Choose)
-        Return r.WaitFor(AddressOf FirstElement, Function(s) Not r.App.Agent.Forms().Contains("fMyWebEdit"))
+        Return r.WaitFor(AddressOf FirstElement, Function(s) Not r.App.Agent.Forms().Contains("fMyWebEdit") AndAlso s.StartsWith(expected))
     End Function
 
     <Fact>
@@ -256,9 +257,9 @@ Public Class MyWebTests
             Assert.Equal("|0|0|0|0|", r.Sql(q))
             Edit(r, "cmnu2Sty", "FREE")
             Assert.Equal("|0|" & r.Site.Sql("archive/obmain.mdb", "SELECT id FROM obj_sty WHERE obj='';") & "|0|0|", r.Sql(q))
-            Assert.StartsWith("Giorno|Finestre|", Edit(r, "cmnu2Obj", "ZO"))
+            Assert.StartsWith("Giorno|Finestre|", Edit(r, "cmnu2Obj", "ZO", "Giorno|Finestre|"))
             Assert.Equal("ZO|8|" & sty & "|0|0|", r.Sql(q))
-            Assert.StartsWith("Giorno|Finestre|" & ChrW(187) & " http://127.0.0.1/x|", Edit(r, "cmnu2Click", "-2"))
+            Assert.StartsWith("Giorno|Finestre|" & ChrW(187) & " http://127.0.0.1/x|", Edit(r, "cmnu2Click", "-2", "Giorno|Finestre|" & ChrW(187)))
             Assert.Equal("ZO|8|" & sty & "|-2|0|http://127.0.0.1/x", r.Sql(q))
             r.App.Agent.Run(AddressOf ResetByContextMenu)
             Assert.Equal("|0|0|0|0|", r.Sql(q))
