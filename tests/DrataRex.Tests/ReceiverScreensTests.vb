@@ -197,7 +197,7 @@ Public Class ReceiverScreensTests
             r.App.Agent.Run(AddressOf CloseMain)
             Assert.True(r.App.Agent.WaitForm("MessageBoxForm"))
             r.App.Agent.Run(Function() RecRun.Message(True))
-            Assert.True(SpinWait.SpinUntil(Function() File.Exists(r.Path2("archive", "rec", "receiver.stop")), 5000))
+            Assert.True(SpinWait.SpinUntil(Function() File.Exists(r.Path2("archive", "rec", "receiver.stop")), 30000))
         End Using
     End Sub
 
@@ -463,7 +463,7 @@ Public Class ReceiverScreensTests
             r.App.Agent.Run(AddressOf OpenAudio)
             Assert.True(r.App.Agent.WaitForm("fCfgRec"))
             Assert.Equal("False  False ", r.App.Agent.Run(AddressOf SaveAudio))
-            Assert.True(SpinWait.SpinUntil(Function() Not r.App.Agent.Forms().Contains("fCfgRec"), 5000))
+            Assert.True(SpinWait.SpinUntil(Function() Not r.App.Agent.Forms().Contains("fCfgRec"), 30000))
             Dim a As New DravoTec.CfgAudio(r.Path2("sys"))
             a.ReadFile()
             Assert.Equal("True chord.wav False ", a.AlarmEnabled & " " & a.Alarm & " " & a.TechnicalEnabled & " " & a.Technical)

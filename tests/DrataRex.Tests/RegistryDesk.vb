@@ -27,7 +27,7 @@ Friend Module RegistryDesk
         Assert.True(app.Agent.WaitForm("fLogin"))
         Environment.SetEnvironmentVariable("DRX_ARG", uid & "|" & pwd)
         app.Agent.Run(AddressOf TypeLogin)
-        Return app.Agent.WaitForm("fMain", 10)
+        Return app.Agent.WaitForm("fMain")
     End Function
 
     ''' <summary>

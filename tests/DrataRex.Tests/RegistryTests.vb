@@ -60,7 +60,7 @@ Public Class RegistryTests
             Assert.DoesNotContain("fMain", app.Agent.Forms())
             Environment.SetEnvironmentVariable("DRX_ARG", "op1|pw1")
             app.Agent.Run(AddressOf TypeLogin)
-            Assert.True(app.Agent.WaitForm("fMain", 10))
+            Assert.True(app.Agent.WaitForm("fMain"))
         End Using
     End Sub
 
