@@ -733,10 +733,16 @@ Partial Public Class fPrg
     ''' </summary>
     Private Sub BGW_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGW.DoWork
         Dim bRunning As Boolean
+        Dim bBusy As Boolean = myComm.ExecutingCommand
         Do
             ' Read before the queues, so what the link queued as it ended is still written.
             bRunning = myComm.IsRunning
             Threading.Thread.Sleep(100)
+            ' The tool items follow the end of a command too, when no line comes with it.
+            If bBusy <> myComm.ExecutingCommand Then
+                bBusy = Not bBusy
+                Invoke(New MethodInvoker(AddressOf CmdMenuHandler))
+            End If
             Dim l As cLogs.tLog3
             While myLogs.Items.TryDequeue(l)
                 Dim s As String = l.DateTime.ToString("HH:mm:ss") & " " & l.Text & " " & l.Note
