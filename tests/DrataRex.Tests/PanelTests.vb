@@ -143,6 +143,11 @@ Friend Module PrgSteps
         Return "clicked"
     End Function
 
+    ''' <summary>The reading fPrgValAna shows for zone 2.</summary>
+    Function Zone2Analog() As String
+        Return Application.OpenForms.OfType(Of fPrgValAna).First().Controls.Find("lv2", True)(0).Text
+    End Function
+
     Function ZoneNames() As String
         Return String.Join(",", Find(Of ListView)("lsw1").Items.Cast(Of ListViewItem).Where(Function(i) i.Name.StartsWith("ZO")).Select(Function(i) i.Name))
     End Function
@@ -162,10 +167,10 @@ Friend Class PrgRun
     Public ReadOnly App As AppRun
     Public ReadOnly PrgFile As String
 
-    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
+    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456", Optional sql As String = "")
         Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);" &
             " INSERT INTO obj_map (id, obj, obj_ord) VALUES (1, 'ZO', 1); INSERT INTO pnl_map (pnl, obj, map, sb, mb, nb, offset, offset2) VALUES (24, 'ZO', 1, 4, -1, 1, 0, 1);" &
-            " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');")
+            " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');" & sql)
         Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
@@ -410,6 +415,25 @@ Public Class PanelTests
             Assert.Equal(2, r.Panel.Status(4))
             r.Click("mnuViewOnlyProgrammedItems")
             Assert.Equal("ZO1,ZO2,ZO3,ZO4,ZO5,ZO6,ZO7,ZO8", r.WaitFor(AddressOf ZoneNames, Function(s) s.StartsWith("ZO1")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheAnalogValueOfAZone()
+        ' The zone command that asks for the analog value (cComm2's ZO_AnalogicValue, 9).
+        Using r As New PrgRun(sql:=" INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) VALUES ('ZO', 3, 'Valore analogico', 9, 0, 1);" &
+                " INSERT INTO pnl_cmd (pnl, obj, cmd, obj_ord, ob) VALUES (24, 'ZO', last_insert_rowid(), 3, 1);")
+            r.Panel.Analog(2) = 200
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("mnuViewCdir")
+            r.App.Agent.Run(AddressOf ShowZones)
+            Assert.Equal("Inclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Valore analogico")
+            Assert.Equal("clicked", r.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
+            Assert.True(r.App.Agent.WaitForm("fPrgValAna"), "fPrgValAna")
+            ' Model 24's scale: 200 of 255 is 2.59 V.
+            Assert.Equal(CSng(2.59).ToString & " Volt", r.App.Agent.Run(AddressOf Zone2Analog))
         End Using
     End Sub
 
