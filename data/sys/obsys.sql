@@ -48,6 +48,7 @@ INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 3, 'Disinseri
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 0, 'Escludi', 7, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=0);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 1, 'Includi', 8, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=1);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 2, 'Reset', 18, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=2);
+INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'ZO', 3, 'Valore analogico', 9, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='ZO' AND obj_ord=3);
 INSERT INTO pnl_obj (pnl, obj, maxi, sb, nb, mb, tbl, offset, ob, sb_2, nb_2, tbl_2, offset_2) VALUES (24, 'GR', 4, 192, 16, 0, 0, 16, 1, 0, 0, 0, 0);
 INSERT INTO pnl_obj (pnl, obj, maxi, sb, nb, mb, tbl, offset, ob, sb_2, nb_2, tbl_2, offset_2) VALUES (24, 'ZO', 8, 64, 16, 0, 0, 16, 1, 0, 0, 0, 0);
 INSERT INTO pnl_cmd (pnl, obj, cmd, obj_ord, ob) SELECT 24, obj, id, obj_ord, 1 FROM obj_cmd WHERE obj IN ('GR', 'ZO') AND mw=1;

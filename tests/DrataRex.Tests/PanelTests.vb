@@ -167,10 +167,10 @@ Friend Class PrgRun
     Public ReadOnly App As AppRun
     Public ReadOnly PrgFile As String
 
-    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456", Optional sql As String = "")
+    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
         Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);" &
             " INSERT INTO obj_map (id, obj, obj_ord) VALUES (1, 'ZO', 1); INSERT INTO pnl_map (pnl, obj, map, sb, mb, nb, offset, offset2) VALUES (24, 'ZO', 1, 4, -1, 1, 0, 1);" &
-            " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');" & sql)
+            " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');")
         Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
@@ -420,9 +420,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub ShowsTheAnalogValueOfAZone()
-        ' The zone command that asks for the analog value (cComm2's ZO_AnalogicValue, 9).
-        Using r As New PrgRun(sql:=" INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) VALUES ('ZO', 3, 'Valore analogico', 9, 0, 1);" &
-                " INSERT INTO pnl_cmd (pnl, obj, cmd, obj_ord, ob) VALUES (24, 'ZO', last_insert_rowid(), 3, 1);")
+        Using r As New PrgRun()
             r.Panel.Analog(2) = 200
             r.App.Agent.Run(AddressOf Connect)
             r.WaitLog("Codice riconosciuto")
