@@ -143,6 +143,32 @@ Friend Module PrgSteps
         Return "clicked"
     End Function
 
+    ''' <summary>Selects the zone DRX_ITEM (1-based) in trw2.</summary>
+    Function SelectZone() As String
+        Dim t As TreeView = Find(Of TreeView)("trw2")
+        t.SelectedNode = t.Nodes(CInt(Environment.GetEnvironmentVariable("DRX_ITEM")) - 1)
+        Return t.SelectedNode.Text
+    End Function
+
+    ''' <summary>Each grid row as caption=value.</summary>
+    Function GridValues() As String
+        Return String.Join("|", Find(Of DataGridView)("grd").Rows.Cast(Of DataGridViewRow).Select(Function(g) g.Cells(0).Value & "=" & g.Cells(1).Value))
+    End Function
+
+    ''' <summary>Double-clicks the value of the grid row captioned DRX_ITEM, as a user edits it.</summary>
+    Function EditCell() As String
+        Dim g As DataGridView = Find(Of DataGridView)("grd")
+        Dim row As Integer = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = Environment.GetEnvironmentVariable("DRX_ITEM")).Index
+        GetType(fPrg).GetMethod("grd_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Prg(), {g, New DataGridViewCellEventArgs(1, row)})
+        Return ""
+    End Function
+
+    ''' <summary>Picks the value DRX_ITEM from the list EditData shows.</summary>
+    Function PickValue() As String
+        Member(Of ContextMenuStrip)("cmnuEditValue").Items.Cast(Of ToolStripItem).First(Function(i) CStr(i.Tag) = Environment.GetEnvironmentVariable("DRX_ITEM")).PerformClick()
+        Return ""
+    End Function
+
     ''' <summary>The reading fPrgValAna shows for zone 2.</summary>
     Function Zone2Analog() As String
         Return Application.OpenForms.OfType(Of fPrgValAna).First().Controls.Find("lv2", True)(0).Text
@@ -432,6 +458,32 @@ Public Class PanelTests
             Assert.True(r.App.Agent.WaitForm("fPrgValAna"), "fPrgValAna")
             ' Model 24's scale: 200 of 255 is 2.59 V.
             Assert.Equal(CSng(2.59).ToString & " Volt", r.App.Agent.Run(AddressOf Zone2Analog))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditsAValueWithItsRuleAndCopiesAnEntry()
+        Using r As New PrgRun()
+            Environment.SetEnvironmentVariable("DRX_ITEM", "1")
+            r.App.Agent.Run(AddressOf SelectZone)
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Esclusa")
+            r.App.Agent.Run(AddressOf EditCell)
+            Assert.Contains("Esclusa=" & ChrW(164), r.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=" & ChrW(164))))
+            ' structR of 24.mdb: a type of 0 clears Esclusa.
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Tipo")
+            r.App.Agent.Run(AddressOf EditCell)
+            Environment.SetEnvironmentVariable("DRX_ITEM", "0")
+            r.App.Agent.Run(AddressOf PickValue)
+            Dim zone1 As String = r.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=-"))
+            Assert.Contains("Esclusa=-", zone1)
+            ' The fields after the name (no copia field).
+            zone1 = zone1.Substring(zone1.IndexOf("|Tipo="))
+            r.Click("cmnuTrw2Copy")
+            Environment.SetEnvironmentVariable("DRX_ITEM", "3")
+            r.App.Agent.Run(AddressOf SelectZone)
+            Assert.DoesNotContain(zone1, r.App.Agent.Run(AddressOf GridValues))
+            r.Click("cmnuTrw2Paste")
+            Assert.EndsWith(zone1, r.WaitFor(AddressOf GridValues, Function(s) s.EndsWith(zone1)))
         End Using
     End Sub
 
