@@ -169,6 +169,18 @@ Friend Module PrgSteps
         Return ""
     End Function
 
+    ''' <summary>Presses OK in fPrgTxt (its file is testi.txt beside the program).</summary>
+    Function TxtOK() As String
+        Dim f As fPrgTxt = Application.OpenForms.OfType(Of fPrgTxt).First()
+        f.BeginInvoke(Sub() f.btnOK.PerformClick())
+        Return f.txtFile.Text
+    End Function
+
+    ''' <summary>Zone 1's name in the program buffer.</summary>
+    Function Zone1Name() As String
+        Return Text.Encoding.ASCII.GetString(Member(Of cComm2)("myComm").Prg.Skip(64).Take(8).ToArray()).Trim()
+    End Function
+
     ''' <summary>The reading fPrgValAna shows for zone 2.</summary>
     Function Zone2Analog() As String
         Return Application.OpenForms.OfType(Of fPrgValAna).First().Controls.Find("lv2", True)(0).Text
@@ -484,6 +496,23 @@ Public Class PanelTests
             Assert.DoesNotContain(zone1, r.App.Agent.Run(AddressOf GridValues))
             r.Click("cmnuTrw2Paste")
             Assert.EndsWith(zone1, r.WaitFor(AddressOf GridValues, Function(s) s.EndsWith(zone1)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportsAndImportsTheTexts()
+        Using r As New PrgRun()
+            r.Click("mnuTxtExport")
+            Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
+            Dim txt As String = r.App.Agent.Run(AddressOf TxtOK)
+            PrgRun.Until(Function() File.Exists(txt))
+            Dim lines As String() = File.ReadAllLines(txt)
+            Assert.Contains("ZO" & vbTab & "1" & vbTab & r.App.Agent.Run(AddressOf Zone1Name), lines)
+            File.WriteAllLines(txt, lines.Select(Function(l) If(l.StartsWith("ZO" & vbTab & "1" & vbTab), "ZO" & vbTab & "1" & vbTab & "Atrio", l)))
+            r.Click("mnuTxtImport")
+            Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
+            r.App.Agent.Run(AddressOf TxtOK)
+            Assert.Equal("Atrio", r.WaitFor(AddressOf Zone1Name, Function(s) s = "Atrio"))
         End Using
     End Sub
 
