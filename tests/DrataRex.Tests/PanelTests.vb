@@ -143,6 +143,49 @@ Friend Module PrgSteps
         Return "clicked"
     End Function
 
+    ''' <summary>Selects the zone DRX_ITEM (1-based) in trw2.</summary>
+    Function SelectZone() As String
+        Dim t As TreeView = Find(Of TreeView)("trw2")
+        t.SelectedNode = t.Nodes(CInt(Environment.GetEnvironmentVariable("DRX_ITEM")) - 1)
+        Return t.SelectedNode.Text
+    End Function
+
+    ''' <summary>Each grid row as caption=value.</summary>
+    Function GridValues() As String
+        Return String.Join("|", Find(Of DataGridView)("grd").Rows.Cast(Of DataGridViewRow).Select(Function(g) g.Cells(0).Value & "=" & g.Cells(1).Value))
+    End Function
+
+    ''' <summary>Double-clicks the value of the grid row captioned DRX_ITEM, as a user edits it.</summary>
+    Function EditCell() As String
+        Dim g As DataGridView = Find(Of DataGridView)("grd")
+        Dim row As Integer = g.Rows.Cast(Of DataGridViewRow).First(Function(x) CStr(x.Cells(0).Value) = Environment.GetEnvironmentVariable("DRX_ITEM")).Index
+        GetType(fPrg).GetMethod("grd_CellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Prg(), {g, New DataGridViewCellEventArgs(1, row)})
+        Return ""
+    End Function
+
+    ''' <summary>Picks the value DRX_ITEM from the list EditData shows.</summary>
+    Function PickValue() As String
+        Member(Of ContextMenuStrip)("cmnuEditValue").Items.Cast(Of ToolStripItem).First(Function(i) CStr(i.Tag) = Environment.GetEnvironmentVariable("DRX_ITEM")).PerformClick()
+        Return ""
+    End Function
+
+    ''' <summary>Presses OK in fPrgTxt (its file is testi.txt beside the program).</summary>
+    Function TxtOK() As String
+        Dim f As fPrgTxt = Application.OpenForms.OfType(Of fPrgTxt).First()
+        f.BeginInvoke(Sub() f.btnOK.PerformClick())
+        Return f.txtFile.Text
+    End Function
+
+    ''' <summary>Zone 1's name in the program buffer.</summary>
+    Function Zone1Name() As String
+        Return Text.Encoding.ASCII.GetString(Member(Of cComm2)("myComm").Prg.Skip(64).Take(8).ToArray()).Trim()
+    End Function
+
+    ''' <summary>The reading fPrgValAna shows for zone 2.</summary>
+    Function Zone2Analog() As String
+        Return Application.OpenForms.OfType(Of fPrgValAna).First().Controls.Find("lv2", True)(0).Text
+    End Function
+
     Function ZoneNames() As String
         Return String.Join(",", Find(Of ListView)("lsw1").Items.Cast(Of ListViewItem).Where(Function(i) i.Name.StartsWith("ZO")).Select(Function(i) i.Name))
     End Function
@@ -410,6 +453,66 @@ Public Class PanelTests
             Assert.Equal(2, r.Panel.Status(4))
             r.Click("mnuViewOnlyProgrammedItems")
             Assert.Equal("ZO1,ZO2,ZO3,ZO4,ZO5,ZO6,ZO7,ZO8", r.WaitFor(AddressOf ZoneNames, Function(s) s.StartsWith("ZO1")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheAnalogValueOfAZone()
+        Using r As New PrgRun()
+            r.Panel.Analog(2) = 200
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.Click("mnuViewCdir")
+            r.App.Agent.Run(AddressOf ShowZones)
+            Assert.Equal("Inclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Valore analogico")
+            Assert.Equal("clicked", r.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
+            Assert.True(r.App.Agent.WaitForm("fPrgValAna"), "fPrgValAna")
+            ' Model 24's scale: 200 of 255 is 2.59 V.
+            Assert.Equal(CSng(2.59).ToString & " Volt", r.App.Agent.Run(AddressOf Zone2Analog))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EditsAValueWithItsRuleAndCopiesAnEntry()
+        Using r As New PrgRun()
+            Environment.SetEnvironmentVariable("DRX_ITEM", "1")
+            r.App.Agent.Run(AddressOf SelectZone)
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Esclusa")
+            r.App.Agent.Run(AddressOf EditCell)
+            Assert.Contains("Esclusa=" & ChrW(164), r.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=" & ChrW(164))))
+            ' structR of 24.mdb: a type of 0 clears Esclusa.
+            Environment.SetEnvironmentVariable("DRX_ITEM", "Tipo")
+            r.App.Agent.Run(AddressOf EditCell)
+            Environment.SetEnvironmentVariable("DRX_ITEM", "0")
+            r.App.Agent.Run(AddressOf PickValue)
+            Dim zone1 As String = r.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=-"))
+            Assert.Contains("Esclusa=-", zone1)
+            ' The fields after the name (no copia field).
+            zone1 = zone1.Substring(zone1.IndexOf("|Tipo="))
+            r.Click("cmnuTrw2Copy")
+            Environment.SetEnvironmentVariable("DRX_ITEM", "3")
+            r.App.Agent.Run(AddressOf SelectZone)
+            Assert.DoesNotContain(zone1, r.App.Agent.Run(AddressOf GridValues))
+            r.Click("cmnuTrw2Paste")
+            Assert.EndsWith(zone1, r.WaitFor(AddressOf GridValues, Function(s) s.EndsWith(zone1)))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportsAndImportsTheTexts()
+        Using r As New PrgRun()
+            r.Click("mnuTxtExport")
+            Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
+            Dim txt As String = r.App.Agent.Run(AddressOf TxtOK)
+            PrgRun.Until(Function() File.Exists(txt))
+            Dim lines As String() = File.ReadAllLines(txt)
+            Assert.Contains("ZO" & vbTab & "1" & vbTab & r.App.Agent.Run(AddressOf Zone1Name), lines)
+            File.WriteAllLines(txt, lines.Select(Function(l) If(l.StartsWith("ZO" & vbTab & "1" & vbTab), "ZO" & vbTab & "1" & vbTab & "Atrio", l)))
+            r.Click("mnuTxtImport")
+            Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
+            r.App.Agent.Run(AddressOf TxtOK)
+            Assert.Equal("Atrio", r.WaitFor(AddressOf Zone1Name, Function(s) s = "Atrio"))
         End Using
     End Sub
 
