@@ -12,6 +12,11 @@ Public Class StartTests
         Return ""
     End Function
 
+    ' fLogin is visible while its Load still runs the start; Shown shows the link once Load is over.
+    Private Shared Function LoginLoaded() As String
+        Return MyProject.Forms.fLogin.lblTaltavio.Visible.ToString()
+    End Function
+
     Private Shared Function LoginWithWrongPassword() As String
         MyProject.Forms.fLogin.txtUID.Text = "123456"
         MyProject.Forms.fLogin.txtPWD.Text = "654321"
@@ -45,6 +50,7 @@ Public Class StartTests
             Assert.Equal("File", site.Sql("archive/obmain.mdb", "SELECT txt FROM txt WHERE id=12;"))
             app.Agent.Run(AddressOf CloseLicence)
             Assert.True(app.Agent.WaitForm("fLogin"))
+            Assert.True(Threading.SpinWait.SpinUntil(Function() app.Agent.Run(AddressOf LoginLoaded) = "True", 60000))
 
             app.Agent.Run(AddressOf LoginWithWrongPassword)
             Assert.True(app.Agent.WaitForm("MessageBoxForm"))
