@@ -283,6 +283,67 @@ Friend Class PrgRun
     End Sub
 End Class
 
+''' <summary>
+''' A relay between the program and the simulated panel that spoils or holds back what it carries,
+''' chunk by chunk (each side writes one frame at a time).
+''' </summary>
+Friend Class LinkFault
+    Implements IDisposable
+
+    Private ReadOnly listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+    ''' <summary>The bytes to pass on for the n-th chunk (from 0) from the panel; Nothing holds it back.</summary>
+    Public ToPc As Func(Of Integer, Byte(), Byte()) = Function(n, b) b
+    ''' <summary>The same for the chunks from the program.</summary>
+    Public ToPanel As Func(Of Integer, Byte(), Byte()) = Function(n, b) b
+
+    ''' <summary>Stands between the panel on panelPort and the program, which is pointed at the relay.</summary>
+    Public Sub New(panelPort As Integer)
+        listener.Start()
+        Dim t As New Thread(Sub()
+                                Try
+                                    Using pc As Net.Sockets.TcpClient = listener.AcceptTcpClient(), panel As New Net.Sockets.TcpClient("127.0.0.1", panelPort)
+                                        Dim back As New Thread(Sub() Pump(panel, pc, Function(n, b) ToPc(n, b))) With {.IsBackground = True}
+                                        back.Start()
+                                        Pump(pc, panel, Function(n, b) ToPanel(n, b))
+                                        back.Join(5000)
+                                    End Using
+                                Catch ex As Exception
+                                End Try
+                            End Sub) With {.IsBackground = True}
+        t.Start()
+        Environment.SetEnvironmentVariable("DRX_PANEL", "127.0.0.1:" & CType(listener.LocalEndpoint, Net.IPEndPoint).Port.ToString)
+    End Sub
+
+    ''' <summary>Carries one direction until either side hangs up, then closes both.</summary>
+    Private Shared Sub Pump(source As Net.Sockets.TcpClient, target As Net.Sockets.TcpClient, change As Func(Of Integer, Byte(), Byte()))
+        Dim buf(4095) As Byte
+        Dim n As Integer = 0
+        Try
+            Do
+                Dim k As Integer = source.GetStream().Read(buf, 0, buf.Length)
+                If k <= 0 Then Exit Do
+                Dim b As Byte() = change(n, buf.Take(k).ToArray())
+                n += 1
+                If b IsNot Nothing Then target.GetStream().Write(b, 0, b.Length)
+            Loop
+        Catch ex As Exception
+        End Try
+        source.Close()
+        target.Close()
+    End Sub
+
+    ''' <summary>A copy of a frame with the byte at index changed.</summary>
+    Public Shared Function Spoil(b As Byte(), index As Integer) As Byte()
+        Dim c As Byte() = CType(b.Clone(), Byte())
+        c(index) = c(index) Xor CByte(1)
+        Return c
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        listener.Stop()
+    End Sub
+End Class
+
 Public Class PanelTests
 
     <Fact>
@@ -522,6 +583,42 @@ Public Class PanelTests
             r.App.Agent.Run(AddressOf Connect)
             r.WaitLog("Codice non riconosciuto")
             Assert.False(r.Panel.LoggedIn)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RefusesAPanelOfAnotherModel()
+        Using r As New PrgRun(model:=26)
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Modello centrale non corretto")
+            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal(&H4E, r.Panel.Received.Single()(0))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IgnoresAFrameThatFailsItsCrcAndTimesOut()
+        Using r As New PrgRun(), fault As New LinkFault(r.Panel.Port)
+            ' The greeting arrives with its model byte changed and its CRC no longer matching; the
+            ' panel repeats nothing within the program's first 5 s.
+            fault.ToPc = Function(n, b) If(n = 0, LinkFault.Spoil(b, 7), b)
+            r.App.Agent.Run(AddressOf Connect)
+            Dim log As String = r.WaitLog("Timeout")
+            Assert.DoesNotContain("Modello", log)
+            Assert.Empty(r.Panel.Received)
+            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HangsUpAfterFiveNaks()
+        Using r As New PrgRun(), fault As New LinkFault(r.Panel.Port)
+            ' Once logged in, every frame of the program reaches the panel with a spoiled CRC.
+            fault.ToPanel = Function(n, b) If(n < 2, b, LinkFault.Spoil(b, b.Length - 1))
+            r.App.Agent.Run(AddressOf Connect)
+            r.WaitLog("Codice riconosciuto")
+            r.WaitLog("NACK OVERFLOW")
+            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
         End Using
     End Sub
 
