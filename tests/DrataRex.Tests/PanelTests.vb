@@ -360,6 +360,31 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub ConnectsOverTheSerialPort()
+        ' Over the serial port the program sends the installer code alone, and its frames go
+        ' without the cipher.
+        Using r As New PrgRun(code:="123456")
+            ' _cfgcomm names COM7: a pseudo-terminal in the working folder that socat joins to the
+            ' panel once the program opens it.
+            r.Panel.Plain = True
+            File.WriteAllText(Path.Combine(r.Site.Base, "sys", "cfg", "_cfgcomm"), DravoTec.Functions.DB_Crypto("7|1|1"))
+            Dim port As String = Path.Combine(Environment.CurrentDirectory, "COM7")
+            Using socat As Process = Process.Start("socat", "pty,link=" & port & ",raw,echo=0,wait-slave tcp:127.0.0.1:" & r.Panel.Port.ToString)
+                Try
+                    PrgRun.Until(Function() File.Exists(port))
+                    r.Click("btnStart")
+                    r.WaitLog("Codice riconosciuto")
+                    Assert.True(r.Panel.LoggedIn)
+                    r.Click("btnStop")
+                    Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+                Finally
+                    If Not socat.HasExited Then socat.Kill()
+                End Try
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReadsAndWritesTheProgrammingWithAndWithoutCodesAndStops()
         Using r As New PrgRun()
             r.App.Agent.Run(AddressOf Connect)
