@@ -458,7 +458,7 @@ Partial Public Class fPrg
             Doc.Save(sPdfOutFile)
             Doc.Close()
             ' Opens the PDF with the program associated with the file type.
-            Process.Start(sPdfOutFile)
+            ShellOpen(sPdfOutFile)
         Catch ex As Exception
             MessageBox.Show(ex.Message & vbNewLine & ex.StackTrace, myCfg.SoftwareName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -186,6 +186,44 @@ Friend Module PrgSteps
         Return Application.OpenForms.OfType(Of fPrgValAna).First().Controls.Find("lv2", True)(0).Text
     End Function
 
+    ''' <summary>Shows the voice menu (trw1's third entry) in trw2 and selects its first entry.</summary>
+    Function SelectVoiceMenu() As String
+        Dim t As TreeView = Find(Of TreeView)("trw1")
+        t.SelectedNode = t.Nodes(0).Nodes(2)
+        Dim m As TreeView = Find(Of TreeView)("trw2")
+        If m.Nodes.Count = 0 Then Return ""
+        m.SelectedNode = m.Nodes(0)
+        Return m.SelectedNode.Text
+    End Function
+
+    ''' <summary>Checks the zones in trw1, the part of the program to print.</summary>
+    Function CheckZones() As String
+        Dim t As TreeView = Find(Of TreeView)("trw1")
+        t.Nodes(0).Nodes(0).Checked = True
+        Return t.Nodes(0).Nodes(0).Text
+    End Function
+
+    ''' <summary>Selects the entry of trw2 whose index is DRX_ITEM.</summary>
+    Function SelectMenuEntry() As String
+        Dim m As TreeView = Find(Of TreeView)("trw2")
+        m.SelectedNode = m.Nodes.Find(Environment.GetEnvironmentVariable("DRX_ITEM"), True)(0)
+        Return m.SelectedNode.Text
+    End Function
+
+    ''' <summary>The entries of trw2, each as its path.</summary>
+    Function MenuEntries() As String
+        Dim l As New List(Of String)
+        Dim walk As Action(Of TreeNodeCollection) = Nothing
+        walk = Sub(nodes)
+                   For Each n As TreeNode In nodes
+                       l.Add(n.FullPath)
+                       walk(n.Nodes)
+                   Next
+               End Sub
+        walk(Find(Of TreeView)("trw2").Nodes)
+        Return String.Join("|", l)
+    End Function
+
     Function ZoneNames() As String
         Return String.Join(",", Find(Of ListView)("lsw1").Items.Cast(Of ListViewItem).Where(Function(i) i.Name.StartsWith("ZO")).Select(Function(i) i.Name))
     End Function
@@ -599,6 +637,61 @@ Public Class PanelTests
             Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
             r.App.Agent.Run(AddressOf TxtOK)
             Assert.Equal("Atrio", r.WaitFor(AddressOf Zone1Name, Function(s) s = "Atrio"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddsAndDeletesEntriesOfTheVoiceMenu()
+        Using r As New PrgRun()
+            r.WaitFor(AddressOf SelectVoiceMenu, Function(s) s <> "")
+            Dim before As String = r.App.Agent.Run(AddressOf MenuEntries)
+            ' A new entry takes the first free slot under the selected entry and is selected in turn.
+            r.Click("cmnuTrw2New")
+            Assert.Contains("|01 Principale » 09 Voce 9|", "|" & r.WaitFor(AddressOf MenuEntries, Function(s) s <> before))
+            r.Click("cmnuTrw2New")
+            Assert.Contains("|01 Principale » 09 Voce 9 » 10 Voce 10|", "|" & r.WaitFor(AddressOf MenuEntries, Function(s) s.Contains("10 Voce 10")))
+            r.Click("btnSave")
+            PrgRun.Until(Function() Not File.ReadAllBytes(r.PrgFile).SequenceEqual(File.ReadAllBytes(Path.Combine(r.Site.Base, "sys", "24.prg"))))
+            Assert.NotEqual(File.ReadAllBytes(Path.Combine(r.Site.Base, "sys", "24.prg")), File.ReadAllBytes(r.PrgFile))
+            ' Deleting an entry takes its sub-entries along; a fixed top-level entry stays.
+            Environment.SetEnvironmentVariable("DRX_ITEM", "9")
+            r.App.Agent.Run(AddressOf SelectMenuEntry)
+            r.Click("cmnuTrw2Del")
+            Assert.Equal(before, r.WaitFor(AddressOf MenuEntries, Function(s) s = before))
+            Environment.SetEnvironmentVariable("DRX_ITEM", "1")
+            r.App.Agent.Run(AddressOf SelectMenuEntry)
+            r.Click("cmnuTrw2Del")
+            Assert.Equal(before, r.App.Agent.Run(AddressOf MenuEntries))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavesTheCheckedPartsOfTheProgramAsAPdf()
+        Using r As New PrgRun()
+            r.App.Agent.Run(AddressOf CheckZones)
+            r.Click("mnuPrint")
+            Dim pdf As String = Path.ChangeExtension(r.PrgFile, ".pdf")
+            PrgRun.Until(Function() File.Exists(pdf) AndAlso New FileInfo(pdf).Length > 0)
+            Dim psi As New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Dim text As String
+            Using p As Process = Process.Start(psi)
+                text = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+            End Using
+            ' Each zone of the program with its parameters, as the grid shows them.
+            Assert.Contains("Programmazione » Zone » 1 Ingresso", text)
+            Assert.Contains("Programmazione » Zone » 8 ", text)
+            Assert.Contains("Ritardata", text)
+            Assert.DoesNotContain("MessageBoxForm", r.App.Agent.Forms())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MakesTheMyWebProfileOfTheProgram()
+        Using r As New PrgRun()
+            r.Click("mnuMyWeb")
+            Assert.True(r.App.Agent.WaitForm("fMyWeb"))
+            Assert.True(File.Exists(Path.ChangeExtension(r.PrgFile, ".mw")))
         End Using
     End Sub
 
