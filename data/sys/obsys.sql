@@ -11,7 +11,7 @@ CREATE TABLE eol_pro (id INTEGER PRIMARY KEY, txt TEXT COLLATE NOCASE);
 CREATE TABLE eolgroup (id INTEGER PRIMARY KEY, txt TEXT COLLATE NOCASE);
 CREATE TABLE rpt (id INTEGER PRIMARY KEY, ideolgroup INTEGER, idr INTEGER, idI INTEGER);
 CREATE TABLE mdm (id INTEGER PRIMARY KEY, txt TEXT COLLATE NOCASE, mdm VARCHAR(255) COLLATE NOCASE, del SMALLINT DEFAULT 0, com SMALLINT, id2 INTEGER);
-CREATE TABLE obj (id INTEGER PRIMARY KEY, obj VARCHAR(255) COLLATE NOCASE, txt TEXT COLLATE NOCASE, ord INTEGER, lng INTEGER, lng1 INTEGER, img INTEGER, img1 INTEGER, img2 INTEGER, mw SMALLINT);
+CREATE TABLE obj (id INTEGER PRIMARY KEY, obj VARCHAR(255) COLLATE NOCASE, txt TEXT COLLATE NOCASE, ord INTEGER, lng INTEGER, lng1 INTEGER, img1 INTEGER, img2 INTEGER, mw SMALLINT);
 CREATE TABLE obj_map (id INTEGER PRIMARY KEY AUTOINCREMENT, obj VARCHAR(255) COLLATE NOCASE, obj_ord INTEGER);
 CREATE TABLE obj_sts (id INTEGER PRIMARY KEY AUTOINCREMENT, obj VARCHAR(255) COLLATE NOCASE, obj_ord INTEGER, txt TEXT COLLATE NOCASE, lng INTEGER, img INTEGER, lvl SMALLINT);
 CREATE TABLE obj_sts_usr (id INTEGER PRIMARY KEY AUTOINCREMENT, obj VARCHAR(255) COLLATE NOCASE, txt TEXT COLLATE NOCASE, details TEXT COLLATE NOCASE);
@@ -38,9 +38,9 @@ INSERT INTO img (id, img, txt, mw, cpy) VALUES (1, 'mw_gr.png', 'Gruppo', 1, 'AX
 INSERT INTO pnl_serie (id, txt, cpy, cvt, cloud, ord, out) VALUES (24, 'Serie di prova', 'AX', 0, 0, 24, 0);
 INSERT INTO pnl (id, txt, txt_large, cpy, px, sz, mw, hlp, serie, ord, out, modules, fw, chkv, chkvv, sb1, eb1, sb2, eb2, sb3, eb3, sb4, eb4, sb5, eb5, n_01, nb_01, nb_02, nb_04, sb_01, sb_02, sb_03, sb_04, sb_05, sb_06, sb_07, sb_09, pa_01, pa_02, pa_03, pa_04, pa_05)
   VALUES (24, 'Modello 24', '|l1:Modello 24|', 'AX', '--', 1024, 1, '', 24, 24, 0, NULL, 0, 0, 0, 0, 1023, 0, 0, 0, 0, 0, 0, 0, 0, 255, 8, 128, 0, 0, 32, 16, 19, 24, 28, 0, 30, 0, 204, 0, 32, 170);
-INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'GR', 'Gruppi', 1, 0, 3201, 0, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='GR');
-INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT 'ZO', 'Zone', 2, 0, 3202, 0, 0, 2, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='ZO');
-INSERT INTO obj (obj, txt, ord, lng, lng1, img, img1, img2, mw) SELECT o, o, 90, 0, 0, 0, 0, 0, 0 FROM (SELECT 'PP' AS o UNION SELECT 'PB' UNION SELECT 'TL' UNION SELECT 'GS') WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj.obj=o);
+INSERT INTO obj (obj, txt, ord, lng, lng1, img1, img2, mw) SELECT 'GR', 'Gruppi', 1, 0, 3201, 0, 1, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='GR');
+INSERT INTO obj (obj, txt, ord, lng, lng1, img1, img2, mw) SELECT 'ZO', 'Zone', 2, 0, 3202, 0, 2, 1 WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj='ZO');
+INSERT INTO obj (obj, txt, ord, lng, lng1, img1, img2, mw) SELECT o, o, 90, 0, 0, 0, 0, 0 FROM (SELECT 'PP' AS o UNION SELECT 'PB' UNION SELECT 'TL' UNION SELECT 'GS') WHERE NOT EXISTS (SELECT 1 FROM obj WHERE obj.obj=o);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 0, 'Inserisci', 1, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=0);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 1, 'Inserisci interno', 2, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=1);
 INSERT INTO obj_cmd (obj, obj_ord, txt, cmd, lng, mw) SELECT 'GR', 2, 'Inserisci parziale', 3, 0, 1 WHERE NOT EXISTS (SELECT 1 FROM obj_cmd WHERE obj='GR' AND obj_ord=2);

@@ -203,6 +203,23 @@ Friend Module PrgSteps
         Return t.Nodes(0).Nodes(0).Text
     End Function
 
+    ''' <summary>
+    ''' Picks the item DRX_ITEM of fPrg's menus as a user does from the open menu (Mono reports the
+    ''' items of the MDI child's merged menu as disabled while the menu is closed).
+    ''' </summary>
+    Function PickMenuItem() As String
+        Member(Of ToolStripItem)(Environment.GetEnvironmentVariable("DRX_ITEM")).PerformClick()
+        Return ""
+    End Function
+
+    ''' <summary>Whether fPrg shows the field devices, the setting saved for the next time, and the devices' names.</summary>
+    Function FieldDevices() As String
+        Dim c As New mCfg.tCfgPrg
+        Get_CfgPrg(myCfg.DirSys, c)
+        If Find(Of SplitContainer)("spRadio").Panel2Collapsed Then Return "hidden " & c.cdir_fd
+        Return "shown " & c.cdir_fd & ": " & String.Join(", ", Find(Of FlowLayoutPanel)("flp").Controls.Cast(Of Control).Select(Function(p) p.Controls.OfType(Of Label).First().Text))
+    End Function
+
     ''' <summary>Selects the entry of trw2 whose index is DRX_ITEM.</summary>
     Function SelectMenuEntry() As String
         Dim m As TreeView = Find(Of TreeView)("trw2")
@@ -243,10 +260,11 @@ Friend Class PrgRun
     Public ReadOnly App As AppRun
     Public ReadOnly PrgFile As String
 
-    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456")
+    Public Sub New(Optional model As Integer = 24, Optional code As String = "123456123456", Optional prepare As Action(Of Site) = Nothing)
         Site.Sql("sys/obsys.mdb", "UPDATE opt SET upg=1; INSERT INTO pnl_cmdfw (pnl, txt, cmd) VALUES (24, 'Centrale', 1000);" &
             " INSERT INTO obj_map (id, obj, obj_ord) VALUES (1, 'ZO', 1); INSERT INTO pnl_map (pnl, obj, map, sb, mb, nb, offset, offset2) VALUES (24, 'ZO', 1, 4, -1, 1, 0, 1);" &
             " INSERT INTO obj_sts (id, obj, txt, img, lvl) VALUES (1, 'ZO', 'Esclusa', 2, 2), (2, 'ZO', 'Inclusa', 2, 0); INSERT INTO pnl_sts (pnl, obj, sts, map) VALUES (24, 'ZO', 1, '(1)'), (24, 'ZO', 2, '(0)');")
+        If prepare IsNot Nothing Then prepare(Site)
         Dim dir As String = Path.Combine(Site.Base, "archive", "pnl", "12")
         Directory.CreateDirectory(dir)
         File.Copy(Path.Combine(Site.Base, "sys", "obsys.mdb"), Path.Combine(Site.Base, "archive", "obmain.mdb"))
@@ -692,6 +710,23 @@ Public Class PanelTests
             r.Click("mnuMyWeb")
             Assert.True(r.App.Agent.WaitForm("fMyWeb"))
             Assert.True(File.Exists(Path.ChangeExtension(r.PrgFile, ".mw")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowsAndClosesTheFieldDevices()
+        ' A model with two radio receivers (family SR), named where the zones are.
+        Using r As New PrgRun(prepare:=Sub(s)
+                                           s.Sql("sys/obsys.mdb", "INSERT INTO pnl_obj (pnl, obj, maxi, sb, nb, mb, tbl, offset, ob) VALUES (24, 'SR01', 2, 64, 16, 0, 0, 16, 1);")
+                                           s.Sql("sys/24.mdb", "INSERT INTO struct (id, idp, ord, txt, idh, view2, maxi, tbl, sb, nb, offset, tblcalc2) VALUES (99, -1, 3, '[cdir SR txt]', '[cdir SR txt]', 9, 2, 0, 64, 16, 16, 0);")
+                                       End Sub)
+            For Each item As String In {"mnuViewCdir", "mnuViewFD"}
+                Environment.SetEnvironmentVariable("DRX_ITEM", item)
+                Assert.Equal("", r.App.Agent.Run(AddressOf PickMenuItem))
+            Next
+            Assert.Equal("shown 1: 01 - Ingresso, 02 - Cucina", r.WaitFor(AddressOf FieldDevices, Function(s) s.StartsWith("shown")))
+            r.Click("btnCloseFD")
+            Assert.Equal("hidden 0", r.WaitFor(AddressOf FieldDevices, Function(s) s.StartsWith("hidden")))
         End Using
     End Sub
 
