@@ -36,6 +36,17 @@ Friend Class AppRun
         Agent = CType(domain.CreateInstanceFromAndUnwrap(Path.Combine(bin, Path.GetFileName(GetType(Agent).Assembly.Location)), GetType(Agent).FullName), Agent)
     End Sub
 
+    ''' <summary>A first start up to fMain: the language chosen, the licence dialog closed, then login.</summary>
+    Public Sub FirstStart(login As Func(Of String))
+        Assert.True(Agent.WaitForm("fCfgLng"))
+        Agent.Run(AddressOf ChooseLanguage)
+        Assert.True(Agent.WaitForm("fLic2"))
+        Agent.Run(AddressOf CloseLicence)
+        Assert.True(Agent.WaitForm("fLogin"))
+        Agent.Run(login)
+        Assert.True(Agent.WaitForm("fMain"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Agent.Run(AddressOf Agent.EndRun)
         main.Join(10000)
@@ -127,3 +138,27 @@ Public Class Agent
         Return r
     End Function
 End Class
+
+''' <summary>
+''' The steps of a first start, run in the program's domain on its window thread.
+''' </summary>
+Friend Module FirstStartSteps
+
+    Function ChooseLanguage() As String
+        DrataRex.My.MyProject.Forms.fCfgLng.Button1.PerformClick()
+        Return ""
+    End Function
+
+    Function CloseLicence() As String
+        DrataRex.My.MyProject.Forms.fLic2.Close()
+        Return ""
+    End Function
+
+    ''' <summary>Logs in with the installation's first code, 123456 / 123456.</summary>
+    Function Login() As String
+        DrataRex.My.MyProject.Forms.fLogin.txtUID.Text = "123456"
+        DrataRex.My.MyProject.Forms.fLogin.txtPWD.Text = "123456"
+        DrataRex.My.MyProject.Forms.fLogin.BeginInvoke(Sub() DrataRex.My.MyProject.Forms.fLogin.btnOK.PerformClick())
+        Return ""
+    End Function
+End Module

@@ -19,34 +19,11 @@ Friend Class MwRun
         File.Copy(Path.Combine(Site.Base, "sys", "24.prg"), Path.Combine(dir, "test.prg"))
         Mw = Path.Combine(dir, "test.mw")
         App = New AppRun(Site.Bin)
-        Assert.True(App.Agent.WaitForm("fCfgLng"))
-        App.Agent.Run(AddressOf ChooseLanguage)
-        Assert.True(App.Agent.WaitForm("fLic2"))
-        App.Agent.Run(AddressOf CloseLicence)
-        Assert.True(App.Agent.WaitForm("fLogin"))
-        App.Agent.Run(AddressOf Login)
-        Assert.True(App.Agent.WaitForm("fMain"))
+        App.FirstStart(AddressOf Login)
         Assert.Equal(Mw, App.Agent.Run(AddressOf OpenProject))
         Assert.True(App.Agent.WaitForm("fMyWeb"))
         WaitFor(AddressOf Opened, Function(s) s = "True")
     End Sub
-
-    Private Shared Function ChooseLanguage() As String
-        MyProject.Forms.fCfgLng.Button1.PerformClick()
-        Return ""
-    End Function
-
-    Private Shared Function CloseLicence() As String
-        MyProject.Forms.fLic2.Close()
-        Return ""
-    End Function
-
-    Private Shared Function Login() As String
-        MyProject.Forms.fLogin.txtUID.Text = "123456"
-        MyProject.Forms.fLogin.txtPWD.Text = "123456"
-        MyProject.Forms.fLogin.BeginInvoke(Sub() MyProject.Forms.fLogin.btnOK.PerformClick())
-        Return ""
-    End Function
 
     Private Shared Function OpenProject() As String
         Dim prg As String = Path.Combine(myCfg.DirDataPanel, "12", "test.prg")
@@ -105,7 +82,6 @@ Friend Class MwRun
         App.Dispose()
     End Sub
 End Class
-
 
 ''' <summary>
 ''' The panel's TFTP server: Debian's tftpd-hpa on 127.0.0.1 and a free port, serving its own folder,

@@ -8,18 +8,6 @@ Imports Stubs
 ''' </summary>
 Friend Module PrgSteps
 
-    Function CloseLicence() As String
-        MyProject.Forms.fLic2.Close()
-        Return ""
-    End Function
-
-    Function Login() As String
-        MyProject.Forms.fLogin.txtUID.Text = "123456"
-        MyProject.Forms.fLogin.txtPWD.Text = "123456"
-        MyProject.Forms.fLogin.BeginInvoke(Sub() MyProject.Forms.fLogin.btnOK.PerformClick())
-        Return ""
-    End Function
-
     Function OpenPrg() As String
         ' The texts of the language file, as a first start loads them.
         LanguageImport(myCfg, cnMain, True, False)

@@ -20,24 +20,8 @@ Friend Class RecRun
 
     Public Sub New()
         App = New AppRun(Site.Bin)
-        Assert.True(App.Agent.WaitForm("fCfgLng"))
-        App.Agent.Run(AddressOf ChooseLanguage)
-        Assert.True(App.Agent.WaitForm("fLic2"))
-        App.Agent.Run(AddressOf CloseLicence)
-        Assert.True(App.Agent.WaitForm("fLogin"))
-        App.Agent.Run(AddressOf Login103)
-        Assert.True(App.Agent.WaitForm("fMain"))
+        App.FirstStart(AddressOf Login103)
     End Sub
-
-    Private Shared Function ChooseLanguage() As String
-        MyProject.Forms.fCfgLng.Button1.PerformClick()
-        Return ""
-    End Function
-
-    Private Shared Function CloseLicence() As String
-        MyProject.Forms.fLic2.Close()
-        Return ""
-    End Function
 
     Private Shared Function Login103() As String
         myCfg.SoftwareVersionID = 103

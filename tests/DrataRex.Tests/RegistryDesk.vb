@@ -23,7 +23,7 @@ Friend Module RegistryDesk
     ''' </summary>
     Function SignIn(app As AppRun, Optional uid As String = "123456", Optional pwd As String = "123456") As Boolean
         Assert.True(app.Agent.WaitForm("fLic2"))
-        app.Agent.Run(AddressOf ShutLicence)
+        app.Agent.Run(AddressOf CloseLicence)
         Assert.True(app.Agent.WaitForm("fLogin"))
         Environment.SetEnvironmentVariable("DRX_ARG", uid & "|" & pwd)
         app.Agent.Run(AddressOf TypeLogin)
@@ -57,11 +57,6 @@ Friend Module RegistryDesk
 
     Function Arg() As String
         Return Environment.GetEnvironmentVariable("DRX_ARG")
-    End Function
-
-    Function ShutLicence() As String
-        MyProject.Forms.fLic2.Close()
-        Return ""
     End Function
 
     Function TypeLogin() As String

@@ -50,7 +50,7 @@ Public Class RegistryTests
         End Using
         Using app As New AppRun(site.Bin)
             Assert.True(app.Agent.WaitForm("fLic2"))
-            app.Agent.Run(AddressOf ShutLicence)
+            app.Agent.Run(AddressOf CloseLicence)
             Assert.True(app.Agent.WaitForm("fLogin"))
             Environment.SetEnvironmentVariable("DRX_ARG", "op1|wrong")
             app.Agent.Run(AddressOf TypeLogin)

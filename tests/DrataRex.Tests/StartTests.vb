@@ -2,16 +2,6 @@ Imports DrataRex.My
 
 Public Class StartTests
 
-    Private Shared Function ChooseLanguage() As String
-        MyProject.Forms.fCfgLng.Button1.PerformClick()
-        Return ""
-    End Function
-
-    Private Shared Function CloseLicence() As String
-        MyProject.Forms.fLic2.Close()
-        Return ""
-    End Function
-
     ' fLogin is visible while its Load still runs the start; Shown shows the link once Load is over.
     Private Shared Function LoginLoaded() As String
         Return MyProject.Forms.fLogin.lblTaltavio.Visible.ToString()
