@@ -50,10 +50,16 @@ Friend Class AppRun
     Public Sub Dispose() Implements IDisposable.Dispose
         Agent.Run(AddressOf Agent.EndRun)
         main.Join(10000)
-        Try
-            AppDomain.Unload(domain)
-        Catch ex As Exception
-        End Try
+        ' Mono's Unload waits for every thread of the domain to end; a thread the program left in a
+        ' wait that can't be broken would hold the whole run, so the unload is given a while only.
+        Dim unload As New Thread(Sub()
+                                     Try
+                                         AppDomain.Unload(domain)
+                                     Catch ex As Exception
+                                     End Try
+                                 End Sub) With {.IsBackground = True}
+        unload.Start()
+        unload.Join(30000)
     End Sub
 End Class
 
