@@ -47,6 +47,17 @@ Friend Class AppRun
         Assert.True(Agent.WaitForm("fMain"))
     End Sub
 
+    ''' <summary>Runs step until check holds on its result, for up to 20 s; gives the last result.</summary>
+    Public Function WaitFor(stepToRun As Func(Of String), check As Func(Of String, Boolean)) As String
+        Dim r As String = ""
+        For i As Integer = 1 To 100
+            r = Agent.Run(stepToRun)
+            If check(r) Then Exit For
+            Thread.Sleep(200)
+        Next
+        Return r
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Agent.Run(AddressOf Agent.EndRun)
         main.Join(10000)

@@ -22,7 +22,7 @@ Friend Class MwRun
         App.FirstStart(AddressOf Login)
         Assert.Equal(Mw, App.Agent.Run(AddressOf OpenProject))
         Assert.True(App.Agent.WaitForm("fMyWeb"))
-        WaitFor(AddressOf Opened, Function(s) s = "True")
+        App.WaitFor(AddressOf Opened, Function(s) s = "True")
     End Sub
 
     Private Shared Function OpenProject() As String
@@ -61,17 +61,6 @@ Friend Class MwRun
     ''' <summary>Texts of a list's items, each with its subitems, one item a line.</summary>
     Public Shared Function Items(lw As ListView) As String
         Return String.Join(vbLf, lw.Items.Cast(Of ListViewItem).Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))))
-    End Function
-
-    ''' <summary>Runs step until check holds on its result, for up to 20 s; gives the last result.</summary>
-    Public Function WaitFor(stepToRun As Func(Of String), check As Func(Of String, Boolean)) As String
-        Dim r As String = ""
-        For i As Integer = 1 To 100
-            r = App.Agent.Run(stepToRun)
-            If check(r) Then Exit For
-            Thread.Sleep(200)
-        Next
-        Return r
     End Function
 
     Public Function Sql(query As String) As String
@@ -221,7 +210,7 @@ Public Class MyWebTests
         Open(r, item, "fMyWebEdit")
         Environment.SetEnvironmentVariable("DRX_NODE", node)
         r.App.Agent.Run(AddressOf Choose)
-        Return r.WaitFor(AddressOf FirstElement, Function(s) Not r.App.Agent.Forms().Contains("fMyWebEdit") AndAlso s.StartsWith(expected))
+        Return r.App.WaitFor(AddressOf FirstElement, Function(s) Not r.App.Agent.Forms().Contains("fMyWebEdit") AndAlso s.StartsWith(expected))
     End Function
 
     <Fact>
@@ -338,7 +327,7 @@ Public Class MyWebTests
             r.Site.Sql(sent, "UPDATE struct SET txt='CASA' WHERE id=1;")
             Open(r, "btnDownload", "fMyWebTFTP2")
             Assert.Equal("", r.App.Agent.Run(AddressOf Receive))
-            Assert.Equal("CASA", r.WaitFor(AddressOf FirstPage, Function(s) s = "CASA"))
+            Assert.Equal("CASA", r.App.WaitFor(AddressOf FirstPage, Function(s) s = "CASA"))
             Assert.Equal("CASA", r.Sql("SELECT txt FROM struct WHERE id=1;"))
         End Using
     End Sub
@@ -416,7 +405,7 @@ Public Class MyWebTests
             r.App.Agent.Run(AddressOf SelectInfo)
             Open(r, "btnImport", "fMyWebImport")
             r.App.Agent.Run(AddressOf ImportZone2WithItsFirstCommand)
-            Assert.Contains("Cucina", r.WaitFor(AddressOf Elements, Function(s) s.Contains("Cucina")))
+            Assert.Contains("Cucina", r.App.WaitFor(AddressOf Elements, Function(s) s.Contains("Cucina")))
             Dim id As String = r.Sql("SELECT id FROM struct WHERE idp=2 AND obj='ZO' AND objix=2 AND txt='Cucina';")
             Assert.NotEqual("", id)
             Assert.Equal("ESCLUDI|" & r.Site.Sql("archive/obmain.mdb", "SELECT id FROM obj_cmd WHERE obj='ZO' AND obj_ord=0;") & "|2", r.Sql("SELECT txt, cmd, cmdix FROM struct WHERE idp=" & id & ";"))

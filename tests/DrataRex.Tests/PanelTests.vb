@@ -279,17 +279,6 @@ Friend Class PrgRun
         Assert.True(done(), stepToRun.Method.Name)
     End Sub
 
-    ''' <summary>Runs step until check holds on its result, for up to 20 s; gives the last result.</summary>
-    Public Function WaitFor(stepToRun As Func(Of String), check As Func(Of String, Boolean)) As String
-        Dim r As String = ""
-        For i As Integer = 1 To 100
-            r = App.Agent.Run(stepToRun)
-            If check(r) Then Exit For
-            Thread.Sleep(200)
-        Next
-        Return r
-    End Function
-
     ''' <summary>Waits up to 20 s for a condition on this side (the panel's memory).</summary>
     Public Shared Sub Until(check As Func(Of Boolean))
         For i As Integer = 1 To 100
@@ -300,7 +289,7 @@ Friend Class PrgRun
 
     ''' <summary>Waits until the log pane holds text count times.</summary>
     Public Function WaitLog(text As String, Optional count As Integer = 1) As String
-        Dim r As String = WaitFor(AddressOf LogPane, Function(s) s.Split({text}, StringSplitOptions.None).Length > count)
+        Dim r As String = App.WaitFor(AddressOf LogPane, Function(s) s.Split({text}, StringSplitOptions.None).Length > count)
         Assert.True(r.Split({text}, StringSplitOptions.None).Length > count, r)
         Return r
     End Function
@@ -308,7 +297,7 @@ Friend Class PrgRun
     ''' <summary>Clicks the named tool item or menu item of fPrg (later, so that a message box it opens can be answered).</summary>
     Public Sub Click(item As String)
         Environment.SetEnvironmentVariable("DRX_ITEM", item)
-        Assert.Equal("clicked", WaitFor(AddressOf ClickItem, Function(s) s = "clicked"))
+        Assert.Equal("clicked", App.WaitFor(AddressOf ClickItem, Function(s) s = "clicked"))
     End Sub
 
     ''' <summary>Waits for a message box and presses its button with the given text.</summary>
@@ -395,10 +384,10 @@ Public Class PanelTests
         Using r As New PrgRun()
             r.App.Agent.Run(AddressOf Connect)
             r.WaitLog("Codice riconosciuto")
-            Assert.Equal("start=False stop=True rec=True", r.WaitFor(AddressOf ToolState, Function(s) s.EndsWith("rec=True")))
+            Assert.Equal("start=False stop=True rec=True", r.App.WaitFor(AddressOf ToolState, Function(s) s.EndsWith("rec=True")))
             Assert.True(r.Panel.LoggedIn)
             r.Click("btnStop")
-            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal("start=True stop=False rec=False", r.App.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
             Assert.False(r.Panel.Connected)
         End Using
     End Sub
@@ -420,7 +409,7 @@ Public Class PanelTests
                     r.WaitLog("Codice riconosciuto")
                     Assert.True(r.Panel.LoggedIn)
                     r.Click("btnStop")
-                    Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+                    Assert.Equal("start=True stop=False rec=False", r.App.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
                 Finally
                     If Not socat.HasExited Then socat.Kill()
                 End Try
@@ -481,7 +470,7 @@ Public Class PanelTests
             Assert.Equal("Comunicazione", r.App.Agent.Run(AddressOf SelectCommunication))
             Assert.Equal("123456", r.App.Agent.Run(AddressOf FirstCell))
             r.Click("cmnuTrw1Rec")
-            Assert.Equal("123478", r.WaitFor(AddressOf FirstCell, Function(s) s = "123478"))
+            Assert.Equal("123478", r.App.WaitFor(AddressOf FirstCell, Function(s) s = "123478"))
         End Using
     End Sub
 
@@ -498,9 +487,9 @@ Public Class PanelTests
             r.Click("cmnuTrw2Reset")
             Assert.Equal("7", r.App.Agent.Run(AddressOf GridRows))
             r.Click("btnAdvPlus")
-            Assert.Equal("8", r.WaitFor(AddressOf GridRows, Function(s) s = "8"))
+            Assert.Equal("8", r.App.WaitFor(AddressOf GridRows, Function(s) s = "8"))
             r.Click("mnuAdvMinus")
-            Assert.Equal("7", r.WaitFor(AddressOf GridRows, Function(s) s = "7"))
+            Assert.Equal("7", r.App.WaitFor(AddressOf GridRows, Function(s) s = "7"))
             r.Click("btnSave")
             PrgRun.Until(Function() Text.Encoding.ASCII.GetString(File.ReadAllBytes(r.PrgFile), 64, 5) = "Porta")
             Assert.Equal(2, File.ReadAllBytes(r.PrgFile)(256))
@@ -575,14 +564,14 @@ Public Class PanelTests
             r.App.Agent.Run(AddressOf ShowZones)
             ' Only the programmed zones (the even ones of sys/24.prg) until all are asked for.
             Assert.Equal("ZO2,ZO4,ZO6,ZO8", r.App.Agent.Run(AddressOf ZoneNames))
-            Assert.Equal("Inclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
+            Assert.Equal("Inclusa", r.App.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
             ' Zone 2 bypassed from the list's command: the panel's status frame shows it.
             Environment.SetEnvironmentVariable("DRX_ITEM", "Escludi")
-            Assert.Equal("clicked", r.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
-            Assert.Equal("Esclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Esclusa"))
+            Assert.Equal("clicked", r.App.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
+            Assert.Equal("Esclusa", r.App.WaitFor(AddressOf Zone2State, Function(s) s = "Esclusa"))
             Assert.Equal(2, r.Panel.Status(4))
             r.Click("mnuViewOnlyProgrammedItems")
-            Assert.Equal("ZO1,ZO2,ZO3,ZO4,ZO5,ZO6,ZO7,ZO8", r.WaitFor(AddressOf ZoneNames, Function(s) s.StartsWith("ZO1")))
+            Assert.Equal("ZO1,ZO2,ZO3,ZO4,ZO5,ZO6,ZO7,ZO8", r.App.WaitFor(AddressOf ZoneNames, Function(s) s.StartsWith("ZO1")))
         End Using
     End Sub
 
@@ -594,9 +583,9 @@ Public Class PanelTests
             r.WaitLog("Codice riconosciuto")
             r.Click("mnuViewCdir")
             r.App.Agent.Run(AddressOf ShowZones)
-            Assert.Equal("Inclusa", r.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
+            Assert.Equal("Inclusa", r.App.WaitFor(AddressOf Zone2State, Function(s) s = "Inclusa"))
             Environment.SetEnvironmentVariable("DRX_ITEM", "Valore analogico")
-            Assert.Equal("clicked", r.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
+            Assert.Equal("clicked", r.App.WaitFor(AddressOf ZoneCommand, Function(s) s = "clicked"))
             Assert.True(r.App.Agent.WaitForm("fPrgValAna"), "fPrgValAna")
             ' Model 24's scale: 200 of 255 is 2.59 V.
             Assert.Equal(CSng(2.59).ToString & " Volt", r.App.Agent.Run(AddressOf Zone2Analog))
@@ -610,13 +599,13 @@ Public Class PanelTests
             r.App.Agent.Run(AddressOf SelectZone)
             Environment.SetEnvironmentVariable("DRX_ITEM", "Esclusa")
             r.App.Agent.Run(AddressOf EditCell)
-            Assert.Contains("Esclusa=" & ChrW(164), r.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=" & ChrW(164))))
+            Assert.Contains("Esclusa=" & ChrW(164), r.App.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=" & ChrW(164))))
             ' structR of 24.mdb: a type of 0 clears Esclusa.
             Environment.SetEnvironmentVariable("DRX_ITEM", "Tipo")
             r.App.Agent.Run(AddressOf EditCell)
             Environment.SetEnvironmentVariable("DRX_ITEM", "0")
             r.App.Agent.Run(AddressOf PickValue)
-            Dim zone1 As String = r.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=-"))
+            Dim zone1 As String = r.App.WaitFor(AddressOf GridValues, Function(s) s.Contains("Esclusa=-"))
             Assert.Contains("Esclusa=-", zone1)
             ' The fields after the name (no copia field).
             zone1 = zone1.Substring(zone1.IndexOf("|Tipo="))
@@ -625,7 +614,7 @@ Public Class PanelTests
             r.App.Agent.Run(AddressOf SelectZone)
             Assert.DoesNotContain(zone1, r.App.Agent.Run(AddressOf GridValues))
             r.Click("cmnuTrw2Paste")
-            Assert.EndsWith(zone1, r.WaitFor(AddressOf GridValues, Function(s) s.EndsWith(zone1)))
+            Assert.EndsWith(zone1, r.App.WaitFor(AddressOf GridValues, Function(s) s.EndsWith(zone1)))
         End Using
     End Sub
 
@@ -642,20 +631,20 @@ Public Class PanelTests
             r.Click("mnuTxtImport")
             Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
             r.App.Agent.Run(AddressOf TxtOK)
-            Assert.Equal("Atrio", r.WaitFor(AddressOf Zone1Name, Function(s) s = "Atrio"))
+            Assert.Equal("Atrio", r.App.WaitFor(AddressOf Zone1Name, Function(s) s = "Atrio"))
         End Using
     End Sub
 
     <Fact>
     Public Sub AddsAndDeletesEntriesOfTheVoiceMenu()
         Using r As New PrgRun()
-            r.WaitFor(AddressOf SelectVoiceMenu, Function(s) s <> "")
+            r.App.WaitFor(AddressOf SelectVoiceMenu, Function(s) s <> "")
             Dim before As String = r.App.Agent.Run(AddressOf MenuEntries)
             ' A new entry takes the first free slot under the selected entry and is selected in turn.
             r.Click("cmnuTrw2New")
-            Assert.Contains("|01 Principale » 09 Voce 9|", "|" & r.WaitFor(AddressOf MenuEntries, Function(s) s <> before))
+            Assert.Contains("|01 Principale » 09 Voce 9|", "|" & r.App.WaitFor(AddressOf MenuEntries, Function(s) s <> before))
             r.Click("cmnuTrw2New")
-            Assert.Contains("|01 Principale » 09 Voce 9 » 10 Voce 10|", "|" & r.WaitFor(AddressOf MenuEntries, Function(s) s.Contains("10 Voce 10")))
+            Assert.Contains("|01 Principale » 09 Voce 9 » 10 Voce 10|", "|" & r.App.WaitFor(AddressOf MenuEntries, Function(s) s.Contains("10 Voce 10")))
             r.Click("btnSave")
             PrgRun.Until(Function() Not File.ReadAllBytes(r.PrgFile).SequenceEqual(File.ReadAllBytes(Path.Combine(r.Site.Base, "sys", "24.prg"))))
             Assert.NotEqual(File.ReadAllBytes(Path.Combine(r.Site.Base, "sys", "24.prg")), File.ReadAllBytes(r.PrgFile))
@@ -663,7 +652,7 @@ Public Class PanelTests
             Environment.SetEnvironmentVariable("DRX_ITEM", "9")
             r.App.Agent.Run(AddressOf SelectMenuEntry)
             r.Click("cmnuTrw2Del")
-            Assert.Equal(before, r.WaitFor(AddressOf MenuEntries, Function(s) s = before))
+            Assert.Equal(before, r.App.WaitFor(AddressOf MenuEntries, Function(s) s = before))
             Environment.SetEnvironmentVariable("DRX_ITEM", "1")
             r.App.Agent.Run(AddressOf SelectMenuEntry)
             r.Click("cmnuTrw2Del")
@@ -678,12 +667,7 @@ Public Class PanelTests
             r.Click("mnuPrint")
             Dim pdf As String = Path.ChangeExtension(r.PrgFile, ".pdf")
             PrgRun.Until(Function() File.Exists(pdf) AndAlso New FileInfo(pdf).Length > 0)
-            Dim psi As New ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-            Dim text As String
-            Using p As Process = Process.Start(psi)
-                text = p.StandardOutput.ReadToEnd()
-                p.WaitForExit()
-            End Using
+            Dim text As String = Site.Output("pdftotext", """" & pdf & """ -")
             ' Each zone of the program with its parameters, as the grid shows them.
             Assert.Contains("Programmazione » Zone » 1 Ingresso", text)
             Assert.Contains("Programmazione » Zone » 8 ", text)
@@ -712,9 +696,9 @@ Public Class PanelTests
                 Environment.SetEnvironmentVariable("DRX_ITEM", item)
                 Assert.Equal("", r.App.Agent.Run(AddressOf PickMenuItem))
             Next
-            Assert.Equal("shown 1: 01 - Ingresso, 02 - Cucina", r.WaitFor(AddressOf FieldDevices, Function(s) s.StartsWith("shown")))
+            Assert.Equal("shown 1: 01 - Ingresso, 02 - Cucina", r.App.WaitFor(AddressOf FieldDevices, Function(s) s.StartsWith("shown")))
             r.Click("btnCloseFD")
-            Assert.Equal("hidden 0", r.WaitFor(AddressOf FieldDevices, Function(s) s.StartsWith("hidden")))
+            Assert.Equal("hidden 0", r.App.WaitFor(AddressOf FieldDevices, Function(s) s.StartsWith("hidden")))
         End Using
     End Sub
 
@@ -732,7 +716,7 @@ Public Class PanelTests
         Using r As New PrgRun(model:=26)
             r.App.Agent.Run(AddressOf Connect)
             r.WaitLog("Modello centrale non corretto")
-            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal("start=True stop=False rec=False", r.App.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
             Assert.Equal(&H4E, r.Panel.Received.Single()(0))
         End Using
     End Sub
@@ -747,7 +731,7 @@ Public Class PanelTests
             Dim log As String = r.WaitLog("Timeout")
             Assert.DoesNotContain("Modello", log)
             Assert.Empty(r.Panel.Received)
-            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal("start=True stop=False rec=False", r.App.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
         End Using
     End Sub
 
@@ -759,7 +743,7 @@ Public Class PanelTests
             r.App.Agent.Run(AddressOf Connect)
             r.WaitLog("Codice riconosciuto")
             r.WaitLog("NACK OVERFLOW")
-            Assert.Equal("start=True stop=False rec=False", r.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal("start=True stop=False rec=False", r.App.WaitFor(AddressOf ToolState, Function(s) s.StartsWith("start=True")))
         End Using
     End Sub
 

@@ -49,17 +49,6 @@ Friend Class RecRun
         Return Path.Combine({Site.Base}.Concat(parts).ToArray())
     End Function
 
-    ''' <summary>Runs step until check holds on its result, for up to 20 s; gives the last result.</summary>
-    Public Function WaitFor(stepToRun As Func(Of String), check As Func(Of String, Boolean)) As String
-        Dim r As String = ""
-        For i As Integer = 1 To 100
-            r = App.Agent.Run(stepToRun)
-            If check(r) Then Exit For
-            Thread.Sleep(200)
-        Next
-        Return r
-    End Function
-
     ''' <summary>
     ''' A process named AlneTo (a copy of sleep) for the process list: AlneTo.exe itself ends at its
     ''' own licence check here, so this plays a running receiver for ProcessIsRunning.
@@ -108,7 +97,7 @@ Public Class ReceiverScreensTests
     <Fact>
     Public Sub StartReceiverRunsAlneToThroughItsRuntimeCopy()
         Using r As New RecRun()
-            Assert.Equal("True", r.WaitFor(AddressOf StartEnabled, Function(s) s = "True"))
+            Assert.Equal("True", r.App.WaitFor(AddressOf StartEnabled, Function(s) s = "True"))
             r.App.Agent.Run(AddressOf StartReceiver)
             Dim log As String = File.ReadAllText(r.Path2("sys", "bin", "_LOG", Date.Today.ToString("yyyyMMdd") & ".txt"))
             Assert.Matches("Avviato \[\d+\] AlneTo", log)
@@ -130,7 +119,7 @@ Public Class ReceiverScreensTests
     Public Sub AMissingAlneToExeGivesTheCodesMessage()
         Using r As New RecRun()
             File.Delete(r.Path2("sys", "bin", "AlneTo.exe"))
-            r.WaitFor(AddressOf StartEnabled, Function(s) s = "True")
+            r.App.WaitFor(AddressOf StartEnabled, Function(s) s = "True")
             r.App.Agent.Run(AddressOf ClickStart)
             Assert.True(r.App.Agent.WaitForm("MessageBoxForm"))
             Assert.Contains("AlneTo.exe NOT EXIST", r.App.Agent.Run(Function() RecRun.Message()))
@@ -146,11 +135,11 @@ Public Class ReceiverScreensTests
     <Fact>
     Public Sub TheReceiverItemsFollowTheProcessList()
         Using r As New RecRun()
-            Assert.Equal("start=True/True stop=False/False", r.WaitFor(AddressOf RecState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal("start=True/True stop=False/False", r.App.WaitFor(AddressOf RecState, Function(s) s.StartsWith("start=True")))
             Dim p As Process = r.FakeReceiver()
-            Assert.Equal("start=False/False stop=True/True", r.WaitFor(AddressOf RecState, Function(s) s.EndsWith("stop=True/True")))
+            Assert.Equal("start=False/False stop=True/True", r.App.WaitFor(AddressOf RecState, Function(s) s.EndsWith("stop=True/True")))
             p.Kill()
-            Assert.Equal("start=True/True stop=False/False", r.WaitFor(AddressOf RecState, Function(s) s.StartsWith("start=True")))
+            Assert.Equal("start=True/True stop=False/False", r.App.WaitFor(AddressOf RecState, Function(s) s.StartsWith("start=True")))
         End Using
     End Sub
 
@@ -172,7 +161,7 @@ Public Class ReceiverScreensTests
         Using r As New RecRun()
             Directory.CreateDirectory(r.Path2("archive", "rec"))
             r.FakeReceiver()
-            r.WaitFor(AddressOf RecState, Function(s) s.EndsWith("stop=True/True"))
+            r.App.WaitFor(AddressOf RecState, Function(s) s.EndsWith("stop=True/True"))
             r.App.Agent.Run(AddressOf StopAndReload)
             Assert.True(File.Exists(r.Path2("archive", "rec", "receiver.stop")))
             Assert.True(File.Exists(r.Path2("archive", "rec", "attesi.reload")))
@@ -194,7 +183,7 @@ Public Class ReceiverScreensTests
     Public Sub WithoutArchiveRecStopWritesNoMarkerAndTheProgramGoesOn()
         Using r As New RecRun()
             r.FakeReceiver()
-            r.WaitFor(AddressOf RecState, Function(s) s.EndsWith("stop=True/True"))
+            r.App.WaitFor(AddressOf RecState, Function(s) s.EndsWith("stop=True/True"))
             r.App.Agent.Run(AddressOf StopOnly)
             Assert.False(Directory.Exists(r.Path2("archive", "rec")))
             Assert.DoesNotContain("MessageBoxForm", r.App.Agent.Forms())
@@ -261,7 +250,7 @@ Public Class ReceiverScreensTests
             r.AddEvent(db, Date.Now.AddMinutes(-1), "123456", "Casa Rossi", 2, "301", "Mancanza rete")
             Assert.Equal("Casa Rossi;Tecnico;Mancanza rete|Casa Rossi;Allarme;Allarme zona 1", r.App.Agent.Run(AddressOf LiveRows))
             r.AddEvent(db, Date.Now, "654321", "Ufficio", 3, "401", "Inserimento")
-            Assert.StartsWith("Ufficio;Accensione;Inserimento|", r.WaitFor(AddressOf LiveRows, Function(s) s.StartsWith("Ufficio")))
+            Assert.StartsWith("Ufficio;Accensione;Inserimento|", r.App.WaitFor(AddressOf LiveRows, Function(s) s.StartsWith("Ufficio")))
 
             r.Site.Sql("archive/obmain.mdb", "INSERT INTO rec (id, txt, tipo, ip, port, autostart, status) VALUES (7, 'Rete', 3, '127.0.0.1', 9050, 1, 0);")
             Assert.Equal("Nuovo|7 Rete", r.App.Agent.Run(AddressOf OpenReceiverFromLive))
@@ -397,11 +386,11 @@ Public Class ReceiverScreensTests
             Using r As New RecRun()
                 Environment.SetEnvironmentVariable("DRX_XREC_PORT", panel.Port.ToString)
                 r.App.Agent.Run(AddressOf FindXrec)
-                Assert.Equal("1 127.0.0.1:" & panel.Port, r.WaitFor(AddressOf Found, Function(s) s <> ""))
+                Assert.Equal("1 127.0.0.1:" & panel.Port, r.App.WaitFor(AddressOf Found, Function(s) s <> ""))
                 ' A port that takes connections but does not greet as an X-REC.
                 Environment.SetEnvironmentVariable("DRX_XREC_PORT", CType(other.LocalEndpoint, IPEndPoint).Port.ToString)
                 r.App.Agent.Run(AddressOf FindXrec)
-                Assert.Equal("0 ", r.WaitFor(AddressOf Found, Function(s) s <> ""))
+                Assert.Equal("0 ", r.App.WaitFor(AddressOf Found, Function(s) s <> ""))
             End Using
         Finally
             panel.Stop()

@@ -199,8 +199,7 @@ Public Class RegistryTests
             Assert.False(app.Agent.WaitForm("MessageBoxForm", 3), "an error box came")
             Dim pdf As String = Directory.GetFiles(folder, "*.pdf").Single()
             Assert.StartsWith("%PDF", File.ReadAllText(pdf).Substring(0, 4))
-            Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim text As String = p.StandardOutput.ReadToEnd()
+            Dim text As String = Site.Output("pdftotext", """" & pdf & """ -")
             Assert.Contains("Villa Rossi", text)
             Assert.Contains("000456", text)
         End Using

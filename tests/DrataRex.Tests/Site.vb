@@ -29,11 +29,18 @@ Friend Class Site
     ''' Runs the sqlite3 program on a database of the site and gives its output.
     ''' </summary>
     Public Function Sql(db As String, query As String) As String
-        Dim psi As New ProcessStartInfo("sqlite3", """" & Path.Combine(Base, db) & """ """ & query & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return Output("sqlite3", """" & Path.Combine(Base, db) & """ """ & query & """").Trim()
+    End Function
+
+    ''' <summary>
+    ''' Runs a program with its arguments and gives what it writes to its output.
+    ''' </summary>
+    Public Shared Function Output(program As String, args As String) As String
+        Dim psi As New ProcessStartInfo(program, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(psi)
             Dim s As String = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
-            Return s.Trim()
+            Return s
         End Using
     End Function
 End Class
