@@ -624,9 +624,11 @@ Public Class PanelTests
             r.Click("mnuTxtExport")
             Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
             Dim txt As String = r.App.Agent.Run(AddressOf TxtOK)
-            PrgRun.Until(Function() File.Exists(txt))
+            ' The file is there before the program has written it out.
+            Dim zone1 As String = "ZO" & vbTab & "1" & vbTab & r.App.Agent.Run(AddressOf Zone1Name)
+            PrgRun.Until(Function() File.Exists(txt) AndAlso File.ReadAllLines(txt).Contains(zone1))
             Dim lines As String() = File.ReadAllLines(txt)
-            Assert.Contains("ZO" & vbTab & "1" & vbTab & r.App.Agent.Run(AddressOf Zone1Name), lines)
+            Assert.Contains(zone1, lines)
             File.WriteAllLines(txt, lines.Select(Function(l) If(l.StartsWith("ZO" & vbTab & "1" & vbTab), "ZO" & vbTab & "1" & vbTab & "Atrio", l)))
             r.Click("mnuTxtImport")
             Assert.True(r.App.Agent.WaitForm("fPrgTxt"), "fPrgTxt")
